@@ -1,0 +1,4 @@
+Partial Class PBCover
+    Inherits System.Windows.Forms.Form
+
+End Class
