@@ -397,7 +397,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
-        Dim existingExcel As Excel = Application.OpenForms.OfType(Of Excel).FirstOrDefault
+        Dim existingExcel As ExcelUtilities = Application.OpenForms.OfType(Of ExcelUtilities).FirstOrDefault
         If existingExcel IsNot Nothing Then
             If existingExcel.WindowState = FormWindowState.Minimized Then
                 existingExcel.WindowState = FormWindowState.Normal
@@ -405,7 +405,7 @@ Public Class Form1
             existingExcel.BringToFront()
             existingExcel.Activate()
         Else
-            Dim excel As New Excel
+            Dim excel As New ExcelUtilities
             excel.Show()
         End If
     End Sub

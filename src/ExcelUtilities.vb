@@ -3,7 +3,7 @@ Imports System.IO
 ''' <summary>
 ''' Each button copies one fixed zip from the program's folder to a place the user picks.
 ''' </summary>
-Public Class Excel
+Public Class ExcelUtilities
 
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
 
