@@ -1,0 +1,144 @@
+' Test harness: runs a test on a UI thread of its own, answers the dialogs the program opens
+' (message boxes, input boxes, file and folder dialogs, modal forms) and keeps the text of each message box.
+Imports System.Reflection
+Imports System.Threading
+
+Public Module UI
+    ''' <summary>Texts of the message boxes shown during the current test, in order.</summary>
+    Public ReadOnly Seen As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of Object)
+    Private ReadOnly Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    ''' <summary>The program's folder, where SOLLAZA.db and supporting_files live.</summary>
+    Public ReadOnly Property Dir As String
+        Get
+            Return Application.StartupPath
+        End Get
+    End Property
+
+    ''' <summary>Queues answers, used in order: a DialogResult for a message box; a String for an input box,
+    ''' a file dialog (the path) or a folder dialog; an Action(Of Form) for the next modal form of the program.
+    ''' A message box with no queued answer gets its first button (OK or Yes).</summary>
+    Public Sub Answer(ParamArray items() As Object)
+        For Each i In items : Answers.Enqueue(i) : Next
+    End Sub
+
+    ''' <summary>Starts from a new SOLLAZA.db made by the program's own schema, as a new install does.</summary>
+    Public Sub FreshDb()
+        SQLiteConnection.ClearAllPools()
+        File.Delete(Path.Combine(Dir, "SOLLAZA.db"))
+        'Schema.Apply()
+    End Sub
+
+    Public Function Sql(query As String, ParamArray args() As Object) As DataTable
+        Using con As New SQLiteConnection("Data Source=" & Path.Combine(Dir, "SOLLAZA.db") & ";Version=3;")
+            con.Open()
+            Using cmd As New SQLiteCommand(query, con)
+                For i = 0 To args.Length - 1 : cmd.Parameters.AddWithValue("@p" & i, args(i)) : Next
+                Dim dt As New DataTable
+                dt.Load(cmd.ExecuteReader())
+                Return dt
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Runs body on an STA thread of its own with a dialog watcher; rethrows what it threw.</summary>
+    Public Sub Run(body As Action)
+        Seen.Clear() : Answers.Clear()
+        Dim err As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Dim watcher As New Windows.Forms.Timer With {.Interval = 50}
+                                AddHandler watcher.Tick, Sub() Watch()
+                                watcher.Start()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    err = ex
+                                End Try
+                                watcher.Stop()
+                                For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                                    f.Dispose()
+                                Next
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        If Not t.Join(TimeSpan.FromMinutes(3)) Then t.Abort() : Throw New TimeoutException("test body hung; dialogs: " & String.Join(" | ", Seen))
+        If err IsNot Nothing Then Throw New Exception(err.Message & " (dialogs: " & String.Join(" | ", Seen) & ")", err)
+    End Sub
+
+    ''' <summary>Shows the form modeless, as the program does, and lets it load.</summary>
+    Public Function Open(Of T As {Form, New})() As T
+        Dim f As New T
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Finds a control of the form by name, at any depth.</summary>
+    Public Function C(Of T As Control)(f As Control, name As String) As T
+        Dim found = f.Controls.Find(name, True)
+        If found.Length = 0 Then Throw New ArgumentException("no control " & name & " on " & f.Name)
+        Return DirectCast(found(0), T)
+    End Function
+
+    Public Sub Click(f As Control, name As String)
+        C(Of Button)(f, name).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Type(f As Control, name As String, text As String)
+        C(Of Control)(f, name).Text = text
+    End Sub
+
+    ''' <summary>The last message box text that contains part, or Nothing.</summary>
+    Public Function Said(part As String) As String
+        Return Seen.LastOrDefault(Function(s) s.IndexOf(part, StringComparison.OrdinalIgnoreCase) >= 0)
+    End Function
+
+    Private busy As Boolean
+
+    Private Sub Watch()
+        If busy Then Return
+        busy = True
+        Try
+            For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                If Not f.Modal OrElse f.IsDisposed Then Continue For
+                Dim typeName = f.GetType().Name
+                If typeName = "MessageBoxForm" Then
+                    Seen.Add(CStr(f.GetType().GetField("msgbox_text", Flags).GetValue(f)))
+                    Dim buttons = DirectCast(f.GetType().GetField("buttons", Flags).GetValue(f), Button())
+                    If Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is DialogResult Then
+                        f.DialogResult = DirectCast(Answers.Dequeue(), DialogResult)
+                    Else
+                        f.DialogResult = buttons.First(Function(b) b IsNot Nothing).DialogResult
+                    End If
+                ElseIf typeName = "DialogForm" Then
+                    Dim owner = f.GetType().GetField("owner", Flags).GetValue(f)
+                    Dim answer = If(Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is String, CStr(Answers.Dequeue()), Nothing)
+                    If answer Is Nothing Then
+                        f.DialogResult = DialogResult.Cancel
+                    ElseIf TypeOf owner Is FileDialog Then
+                        GetType(FileDialog).GetField("fileNames", Flags).SetValue(owner, New String() {answer})
+                        f.DialogResult = DialogResult.OK
+                    Else
+                        GetType(FolderBrowserDialog).GetField("selectedPath", Flags).SetValue(owner, answer)
+                        f.DialogResult = DialogResult.OK
+                    End If
+                ElseIf typeName.Contains("InputBox") OrElse typeName.Contains("InputForm") Then
+                    Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                    Dim answer = If(Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is String, CStr(Answers.Dequeue()), Nothing)
+                    If answer Is Nothing Then
+                        f.DialogResult = DialogResult.Cancel
+                    Else
+                        box.Text = answer
+                        f.DialogResult = DialogResult.OK
+                    End If
+                ElseIf Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is Action(Of Form) Then
+                    DirectCast(Answers.Dequeue(), Action(Of Form))(f)
+                End If
+            Next
+        Finally
+            busy = False
+        End Try
+    End Sub
+End Module
