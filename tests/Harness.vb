@@ -7,6 +7,7 @@ Public Module UI
     ''' <summary>Texts of the message boxes shown during the current test, in order.</summary>
     Public ReadOnly Seen As New List(Of String)
     Private ReadOnly Answers As New Queue(Of Object)
+    Private ReadOnly Handled As New HashSet(Of Form)
     Private ReadOnly Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
     ''' <summary>The program's folder, where SOLLAZA.db and supporting_files live.</summary>
@@ -27,7 +28,7 @@ Public Module UI
     Public Sub FreshDb()
         SQLiteConnection.ClearAllPools()
         File.Delete(Path.Combine(Dir, "SOLLAZA.db"))
-        'Schema.Apply()
+        Schema.Apply()
     End Sub
 
     Public Function Sql(query As String, ParamArray args() As Object) As DataTable
@@ -44,7 +45,7 @@ Public Module UI
 
     ''' <summary>Runs body on an STA thread of its own with a dialog watcher; rethrows what it threw.</summary>
     Public Sub Run(body As Action)
-        Seen.Clear() : Answers.Clear()
+        Seen.Clear() : Answers.Clear() : Handled.Clear()
         Dim err As Exception = Nothing
         Dim t As New Thread(Sub()
                                 Dim watcher As New Windows.Forms.Timer With {.Interval = 50}
@@ -62,7 +63,7 @@ Public Module UI
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
-        If Not t.Join(TimeSpan.FromMinutes(3)) Then t.Abort() : Throw New TimeoutException("test body hung; dialogs: " & String.Join(" | ", Seen))
+        If Not t.Join(TimeSpan.FromSeconds(20)) Then t.Abort() : Throw New TimeoutException("test body hung; dialogs: " & String.Join(" | ", Seen))
         If err IsNot Nothing Then Throw New Exception(err.Message & " (dialogs: " & String.Join(" | ", Seen) & ")", err)
     End Sub
 
@@ -102,15 +103,16 @@ Public Module UI
         busy = True
         Try
             For Each f In Application.OpenForms.Cast(Of Form).ToList()
-                If Not f.Modal OrElse f.IsDisposed Then Continue For
+                If Not f.Modal OrElse f.IsDisposed OrElse Handled.Contains(f) Then Continue For
+                Handled.Add(f)
                 Dim typeName = f.GetType().Name
                 If typeName = "MessageBoxForm" Then
                     Seen.Add(CStr(f.GetType().GetField("msgbox_text", Flags).GetValue(f)))
-                    Dim buttons = DirectCast(f.GetType().GetField("buttons", Flags).GetValue(f), Button())
+                    Dim buttons = DirectCast(f.GetType().GetField("msgbox_buttons", Flags).GetValue(f), MessageBoxButtons)
                     If Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is DialogResult Then
                         f.DialogResult = DirectCast(Answers.Dequeue(), DialogResult)
                     Else
-                        f.DialogResult = buttons.First(Function(b) b IsNot Nothing).DialogResult
+                        f.DialogResult = If(buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel, DialogResult.Yes, DialogResult.OK)
                     End If
                 ElseIf typeName = "DialogForm" Then
                     Dim owner = f.GetType().GetField("owner", Flags).GetValue(f)
@@ -118,13 +120,13 @@ Public Module UI
                     If answer Is Nothing Then
                         f.DialogResult = DialogResult.Cancel
                     ElseIf TypeOf owner Is FileDialog Then
-                        GetType(FileDialog).GetField("fileNames", Flags).SetValue(owner, New String() {answer})
-                        f.DialogResult = DialogResult.OK
+                        DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(owner), ComboBox).Text = answer
+                        DirectCast(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(owner), Button).PerformClick()
                     Else
                         GetType(FolderBrowserDialog).GetField("selectedPath", Flags).SetValue(owner, answer)
                         f.DialogResult = DialogResult.OK
                     End If
-                ElseIf typeName.Contains("InputBox") OrElse typeName.Contains("InputForm") Then
+                ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox)().Any() Then ' VB's InputBox
                     Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
                     Dim answer = If(Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is String, CStr(Answers.Dequeue()), Nothing)
                     If answer Is Nothing Then
