@@ -437,6 +437,10 @@ Partial Public Class PBCover
 
     End Sub
 
+    Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
+
+    End Sub
+
     Private Sub Button8_Click(sender As Object, e As EventArgs)
 
     End Sub

@@ -6,7 +6,7 @@ Imports System.Text.RegularExpressions
 Partial Public Class PBCover
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs)
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button7.Click
         ' Import BO New Acc Data 
         If Application.OpenForms.OfType(Of BOVouchers)().Any() Then
             MsgBox("First close the BO Voucher Checking page and then try to import the data.", MsgBoxStyle.Exclamation)

@@ -66,7 +66,7 @@ Partial Public Class PBCover
         End If
 
         Try
-            Dim dbPath As String = IO.Path.Combine(Application.StartupPath, "supporting_files", "SOLLAZA.db")
+            Dim dbPath As String = IO.Path.Combine(Application.StartupPath, "SOLLAZA.db")
             Dim connStr As String = "Data Source=" & dbPath & ";Version=3;"
 
             If File.Exists(dbPath) Then
