@@ -649,7 +649,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button20_Click(sender As Object, e As EventArgs) Handles Button20.Click
-        Dim existingBOPRR As PBCover1 = Application.OpenForms.OfType(Of PBCover1).FirstOrDefault
+        Dim existingBOPRR As PBCover = Application.OpenForms.OfType(Of PBCover).FirstOrDefault
         If existingBOPRR IsNot Nothing Then
             If existingBOPRR.WindowState = FormWindowState.Minimized Then
                 existingBOPRR.WindowState = FormWindowState.Normal
@@ -657,7 +657,7 @@ Public Class Form1
             existingBOPRR.BringToFront()
             existingBOPRR.Activate()
         Else
-            Dim boPRR As New PBCover1
+            Dim boPRR As New PBCover
             boPRR.Show()
         End If
     End Sub
