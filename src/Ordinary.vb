@@ -670,13 +670,13 @@ Public Class Ordinary
                                 ' Children are released before their parents, and Quit comes
                                 ' before the application is released, so the Excel process can
                                 ' end.
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(usedRange)
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(headerRange)
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(worksheet)
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(workbook)
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(excelWorkbooks)
+                                If System.Runtime.InteropServices.Marshal.IsComObject(usedRange) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(usedRange)
+                                If System.Runtime.InteropServices.Marshal.IsComObject(headerRange) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(headerRange)
+                                If System.Runtime.InteropServices.Marshal.IsComObject(worksheet) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(worksheet)
+                                If System.Runtime.InteropServices.Marshal.IsComObject(workbook) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(workbook)
+                                If System.Runtime.InteropServices.Marshal.IsComObject(excelWorkbooks) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(excelWorkbooks)
                                 excelApp.Quit()
-                                System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+                                If System.Runtime.InteropServices.Marshal.IsComObject(excelApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
 
                                 totalFilesGenerated += 1
                                 generatedFiles.Add($"• {fileName} ({rowCount} articles)")

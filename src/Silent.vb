@@ -1415,9 +1415,9 @@ Public Class Silent
         Finally
             Me.Cursor = Cursors.Default
             ' Clean up memory references explicitly to avoid background Excel processes
-            If sheet1 IsNot Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(sheet1) : sheet1 = Nothing
-            If excelWb IsNot Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(excelWb) : excelWb = Nothing
-            If excelApp IsNot Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(excelApp) : excelApp = Nothing
+            If sheet1 IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(sheet1) Then Runtime.InteropServices.Marshal.ReleaseComObject(sheet1) : sheet1 = Nothing
+            If excelWb IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(excelWb) Then Runtime.InteropServices.Marshal.ReleaseComObject(excelWb) : excelWb = Nothing
+            If excelApp IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(excelApp) Then Runtime.InteropServices.Marshal.ReleaseComObject(excelApp) : excelApp = Nothing
         End Try
     End Sub
 End Class

@@ -73,7 +73,7 @@ Partial Public Class SplEB
             System.IO.File.WriteAllText(desktopPath, sbHtml.ToString())
             ' UseShellExecute opens the file with its associated application instead of running
             ' it.
-            System.Diagnostics.Process.Start(New ProcessStartInfo(desktopPath) With {.UseShellExecute = True})
+            Process.Start(New ProcessStartInfo(desktopPath) With {.UseShellExecute = True})
         Catch ex As Exception
             MsgBox("Error applying modifications: " & ex.Message)
         End Try
@@ -258,7 +258,7 @@ Partial Public Class SplEB
             sbHtml.AppendLine("</body></html>")
 
             System.IO.File.WriteAllText(docPath, sbHtml.ToString())
-            System.Diagnostics.Process.Start(New ProcessStartInfo(docPath) With {.UseShellExecute = True})
+            Process.Start(New ProcessStartInfo(docPath) With {.UseShellExecute = True})
         Catch ex As Exception
             MsgBox("Report Generation Error : " & ex.Message, MsgBoxStyle.Critical)
         End Try

@@ -292,9 +292,9 @@ Partial Public Class SplEB
         Finally
             ' Restore cursor and release COM objects
             Me.Cursor = Cursors.Default
-            If xlWS IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWS) : xlWS = Nothing
-            If xlWB IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWB) : xlWB = Nothing
-            If xlApp IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp) : xlApp = Nothing
+            If xlWS IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(xlWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWS) : xlWS = Nothing
+            If xlWB IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(xlWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWB) : xlWB = Nothing
+            If xlApp IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(xlApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp) : xlApp = Nothing
         End Try
     End Sub
 
@@ -402,9 +402,9 @@ Partial Public Class SplEB
         Finally
             ' Restore cursor and release COM objects
             Me.Cursor = Cursors.Default
-            If xlWS IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWS) : xlWS = Nothing
-            If xlWB IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWB) : xlWB = Nothing
-            If xlApp IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp) : xlApp = Nothing
+            If xlWS IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(xlWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWS) : xlWS = Nothing
+            If xlWB IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(xlWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlWB) : xlWB = Nothing
+            If xlApp IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(xlApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(xlApp) : xlApp = Nothing
         End Try
     End Sub
 
