@@ -1036,6 +1036,10 @@ Public Class BOHVW
 
                 ' This finds next sequential number to pass into fields below
                 Dim activeMemoNoCounter As Integer = maxMemoNo + 1
+                Dim slNoBase As Integer
+                Using slCmd As New SQLiteCommand("SELECT COALESCE(MAX([SlNo]), 0) FROM BOHVW", conn)
+                    slNoBase = Convert.ToInt32(slCmd.ExecuteScalar())
+                End Using
 
                 ' Extract temporary data matching exact columns defined
                 Dim stagedDataTable As New DataTable
@@ -1083,7 +1087,7 @@ Public Class BOHVW
                             insertCmd.Parameters.Clear()
 
                             ' Configure values with serial mapping corrections
-                            insertCmd.Parameters.AddWithValue("@SlNo", stagedRow("SlNo").ToString())
+                            insertCmd.Parameters.AddWithValue("@SlNo", (slNoBase + CInt(stagedRow("SlNo"))).ToString())
                             insertCmd.Parameters.AddWithValue("@MemoNo", activeMemoNoCounter.ToString())
                             insertCmd.Parameters.AddWithValue("@MemoYear", dynamicMemoFinYear)
 
