@@ -490,12 +490,11 @@ Partial Public Class SplEB
                                                 "yyyy-MM-dd", "yyyy/MM/dd", "dd-MMM-yyyy", "dd-MM-yy", "dd/MM/yy"
                                             }
 
-                                            ' The invariant culture reads ambiguous slash dates
-                                            ' month-first, so "03/04/2024" becomes 4 March. The
-                                            ' day-first exact formats are tried only when that
-                                            ' parse fails.
-                                            If Date.TryParse(balanceDate, CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) OrElse
-                                               Date.TryParseExact(balanceDate, formats, CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) Then
+                                            ' The day-first exact formats come first, so "03/04/2024"
+                                            ' is 3 April; the invariant culture (month-first) only
+                                            ' reads what none of them fits.
+                                            If Date.TryParseExact(balanceDate, formats, CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) OrElse
+                                               Date.TryParse(balanceDate, CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) Then
                                                 ' Every recognised date is stored as dd-MM-yyyy.
                                                 ' Text that cannot be parsed is kept as it is.
                                                 balanceMDLTcalc = parsedDate.ToString("dd-MM-yyyy")
