@@ -86,6 +86,7 @@ Partial Public Class SBLOD
     End Sub
 
     Private Sub Button60_Click(sender As Object, e As EventArgs) Handles Button60.Click
+        LoadAvailableChequeBooksToComboBox()
         GroupBox11.Parent = Me
         GroupBox21.Parent = Me
         GroupBox22.Parent = Me

@@ -23,6 +23,7 @@ Partial Public Class SBLOD
 
         ' 3. CREATE THE TABLE HERE - before loading the grid
         CreateATMRegisterTables()
+        CreateChequeRegisterTables()
 
         LoadAccountTypeComboBoxes(CB5, CB6, CB7, CB9)
 

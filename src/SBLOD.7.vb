@@ -457,8 +457,6 @@ Partial Public Class SBLOD
                             UpdateDPBPendingCount(dt)
                         ElseIf dgv.Name = "DgvFreeze1" OrElse dgv.Name = "DgvFreeze" Then
                             UpdateFreezePendingCount(dt)
-                        ElseIf dgv.Name = "DgvTransfer1" OrElse dgv.Name = "DgvTransfer" Then
-                            UpdateFreezePendingCount(dt)
                         End If
                     End If
                 End If

@@ -597,5 +597,20 @@ Partial Public Class SBLOD
     Private Sub Button34_Click(sender As Object, e As EventArgs)
         SaveATMReceipt()
     End Sub
+    Private Sub Button43_Click(sender As Object, e As EventArgs) Handles Button43.Click
+        LoadChequeMasterToGrid(dgvCqmaster)
+        LoadChequeRegisterToGrid(dgvCqreg)
+        GroupBox21.Parent = Me
+        GroupBox1.Visible = False
+        GroupBox3.Visible = False
+        GroupBox9.Visible = False
+        GroupBox11.Visible = False
+        Dim centerX As Integer = Math.Max(0, (Me.ClientSize.Width - Me.GroupBox9.Width) \ 2)
+        Dim centerY As Integer = Math.Max(60, (Me.ClientSize.Height - Me.GroupBox9.Height) \ 2)
+        Me.GroupBox21.Location = New Point(centerX, centerY)
+        Me.GroupBox21.BringToFront()
+        Me.GroupBox21.Visible = True
+        Button48.PerformClick()
+    End Sub
 
 End Class
