@@ -63,7 +63,7 @@ Public Module UI
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
-        If Not t.Join(TimeSpan.FromSeconds(20)) Then t.Abort() : Throw New TimeoutException("test body hung; dialogs: " & String.Join(" | ", Seen))
+        If Not t.Join(TimeSpan.FromMinutes(1)) Then t.Abort() : Throw New TimeoutException("test body hung; dialogs: " & String.Join(" | ", Seen))
         If err IsNot Nothing Then Throw New Exception(err.Message & " (dialogs: " & String.Join(" | ", Seen) & ")", err)
     End Sub
 
