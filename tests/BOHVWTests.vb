@@ -18,15 +18,8 @@ Public Class BOHVWTests
                "'Ram Kumar','Vill Rampur','Rampur BO',@p4,'SPM, Rampur SO','The IP, Sub Division')", slNo, memoNo, acc, "S" & slNo, memoDate)
     End Sub
 
-    Friend Shared Function TempFile(name As String, text As String) As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "hvw" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(folder, name), text)
-        Return Path.Combine(folder, name)
-    End Function
-
     Private Shared Function Hftr(amountLow As String, ParamArray lines() As String) As String
-        Return TempFile("HFTR.txt", "Financial Transactions Inquiry Report" & vbCrLf & "Delivery Channel : SDP" & vbCrLf & "GL SbHead Code : 30001" & vbCrLf &
+        Return UI.TempFile("HFTR.txt", "Financial Transactions Inquiry Report" & vbCrLf & "Delivery Channel : SDP" & vbCrLf & "GL SbHead Code : 30001" & vbCrLf &
                         "Part Tran Type : D" & vbCrLf & "Tran Amt Low : " & amountLow & vbCrLf & "Tran Date   Tran ID   Account   Channel   Amount" & vbCrLf &
                         String.Join(vbCrLf, lines) & vbCrLf)
     End Function
@@ -37,7 +30,7 @@ Public Class BOHVWTests
         UI.Sql("INSERT INTO [Last Balance] ([Acc no],[Name]) VALUES ('0999999999','Old Row')")
         Dim row = {"1", "123456789", "SB", "RAM KUMAR", "", "C001", "", "", "", "", "", "", """VILL RAMPUR,DIST X""", "", "5000", "01-04-2025", "Active",
                    "", "", "", "", "", "RAMPUR SO"}
-        Dim csv = TempFile("LastBalance.csv", "S.No,Account No,Type,Name" & vbCrLf & String.Join(",", row) & vbCrLf)
+        Dim csv = UI.TempFile("LastBalance.csv", "S.No,Account No,Type,Name" & vbCrLf & String.Join(",", row) & vbCrLf)
         UI.Run(Sub()
                    Dim f = UI.Open(Of BOHVW)()
                    UI.Click(f, "Button2")

@@ -13,20 +13,13 @@ Public Class BOPRRTests
         Next
     End Sub
 
-    ''' <summary>Brings a tab page forward, as the user does before using its controls.</summary>
-    Private Shared Sub ShowTab(f As Form, page As String)
-        Dim tabs = UI.C(Of TabControl)(f, "TabControl1")
-        tabs.SelectedTab = tabs.TabPages(page)
-        Application.DoEvents()
-    End Sub
-
     <Fact>
     Public Sub SaveRecordsAUsedReceiptOnEachTab()
         Seed()
         UI.Run(Sub()
                    Dim f = UI.Open(Of BOPRR)()
                    For Each n In {"1", "2", "3"}
-                       ShowTab(f, {"TabPage1", "TabPage5", "TabPage3"}(CInt(n) - 1))
+                       UI.ShowTab(f, {"TabPage1", "TabPage5", "TabPage3"}(CInt(n) - 1))
                        UI.C(Of ComboBox)(f, "CBOffice" & n).SelectedIndex = 0
                        UI.Type(f, "TBdate" & n, Today)
                        UI.Type(f, "TBRno" & n, "1")
@@ -71,7 +64,7 @@ Public Class BOPRRTests
         UI.Run(Sub()
                    Dim f = UI.Open(Of BOPRR)()
                    For Each t In {("1", "Button8", "TabPage1"), ("2", "Button12", "TabPage5"), ("3", "Button9", "TabPage3")}
-                       ShowTab(f, t.Item3)
+                       UI.ShowTab(f, t.Item3)
                        UI.C(Of ComboBox)(f, "CBOffice" & t.Item1).SelectedIndex = 0
                        UI.Click(f, t.Item2)
                    Next
@@ -86,7 +79,7 @@ Public Class BOPRRTests
         Seed()
         UI.Run(Sub()
                    Dim f = UI.Open(Of BOPRR)()
-                   ShowTab(f, "TabPage2")
+                   UI.ShowTab(f, "TabPage2")
                    UI.C(Of ComboBox)(f, "CBPRType").SelectedIndex = 1
                    UI.C(Of ComboBox)(f, "CBOffice4").SelectedIndex = 1
                    UI.Type(f, "TBRno4", "7")
@@ -103,7 +96,7 @@ Public Class BOPRRTests
         UI.Sql("INSERT INTO BOPRC (PRType, BOName, BookNo, PRNo, Remarks) VALUES ('SB26', 'Rampur BO', 7, 3, 'Cancelled'), ('MS87', 'Rampur BO', 9, 5, 'Cancelled')")
         UI.Run(Sub()
                    Dim f = UI.Open(Of BOPRR)()
-                   ShowTab(f, "TabPage2")
+                   UI.ShowTab(f, "TabPage2")
                    UI.C(Of ComboBox)(f, "CBOffice4").SelectedIndex = 0
                    UI.Click(f, "Button13")
                    Assert.NotNull(UI.Said("Deleted successfully"))
@@ -118,7 +111,7 @@ Public Class BOPRRTests
         Dim started = DateTime.Now.AddSeconds(-1)
         UI.Run(Sub()
                    Dim f = UI.Open(Of BOPRR)()
-                   ShowTab(f, "TabPage4")
+                   UI.ShowTab(f, "TabPage4")
                    UI.C(Of ComboBox)(f, "CBOffice11").SelectedIndex = 0
                    UI.Type(f, "TBFrom", Yesterday.ToString("dd-MM-yyyy"))
                    UI.Type(f, "TBTo", Today)

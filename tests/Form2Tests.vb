@@ -3,13 +3,6 @@ Imports ClosedXML.Excel
 Public Class Form2Tests
     Private Const Office As String = "BO12345678901"
 
-    ''' <summary>A new folder named LOT in a temp folder of its own.</summary>
-    Private Shared Function NewLot() As String
-        Dim lot = Path.Combine(Path.GetTempPath(), "bo" & Guid.NewGuid().ToString("N"), "LOT")
-        Directory.CreateDirectory(lot)
-        Return lot
-    End Function
-
     ''' <summary>The day's BO report as Form2 reads it: title in L3, SOLID in G11; per row S No (C), type (E),
     ''' account (F), scheme (I), Tran ID (M), date (O), office (P), deposit (U) and withdrawal (Y) of the Today layout.</summary>
     Private Shared Sub SaveReport(file As String, title As String, ParamArray rows()() As Object)
@@ -41,7 +34,7 @@ Public Class Form2Tests
     Public Sub ImportTheDaysReportFromTheLotFolderOpensItsVouchers()
         UI.FreshDb()
         UI.Sql("INSERT INTO BOnamesck ([Facility ID], [Name of the BO]) VALUES (@p0, 'Rampur BO')", Office)
-        Dim lot = NewLot()
+        Dim lot = UI.TempDir("LOT")
         SaveReport(Path.Combine(lot, "REPORT.xlsx"), "Long Book Detailed Report - SDP & AO (Today)",
                    {1, "RICT", "1234567890", "SBGEN", "S1", Office & " Rampur", 1000, Nothing},
                    {2, "RICT", "123456780384", "SBGEN", "S1", "", 20, Nothing},
@@ -90,7 +83,7 @@ Public Class Form2Tests
     <Fact>
     Public Sub ImportIppbTotalsPerOffice()
         UI.FreshDb()
-        Dim lot = NewLot()
+        Dim lot = UI.TempDir("LOT")
         UI.Sql("INSERT INTO BOnamesck ([Facility ID], [Name of the BO]) VALUES (@p0, 'Rampur BO')", Office)
         UI.Sql("INSERT INTO SystemConfig (Key, Value) VALUES ('LOT', @p0)", lot)
         Using wb As New XLWorkbook()
@@ -128,7 +121,7 @@ Public Class Form2Tests
     <Fact>
     Public Sub FolderAndReportAreRefusedWhenWrong()
         UI.FreshDb()
-        Dim lot = NewLot()
+        Dim lot = UI.TempDir("LOT")
         SaveReport(Path.Combine(lot, "REPORTMIS.xlsx"), "Long Book Summary Report")
         UI.Run(Sub()
                    Dim f = UI.Open(Of Form2)()

@@ -43,6 +43,28 @@ Public Module UI
         End Using
     End Function
 
+    ''' <summary>A new folder of the test's own under the temp folder, or a sub-folder of that name in it (e.g. LOT).</summary>
+    Public Function TempDir(Optional subFolder As String = "") As String
+        Dim folder = Path.Combine(Path.GetTempPath(), "renverex-" & Guid.NewGuid().ToString("N"), subFolder)
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>Writes text to a file of that name in a new temp folder and returns its path.</summary>
+    Public Function TempFile(name As String, text As String) As String
+        Dim file = Path.Combine(TempDir(), name)
+        IO.File.WriteAllText(file, text)
+        Return file
+    End Function
+
+    ''' <summary>Brings a page of the form's TabControl1 forward, as a user does before using its controls.</summary>
+    Public Function ShowTab(Of T As Form)(f As T, page As String) As T
+        Dim tabs = C(Of TabControl)(f, "TabControl1")
+        tabs.SelectedTab = tabs.TabPages(page)
+        Application.DoEvents()
+        Return f
+    End Function
+
     ''' <summary>Runs body on an STA thread of its own with a dialog watcher; rethrows what it threw.</summary>
     Public Sub Run(body As Action)
         Seen.Clear() : Answers.Clear() : Handled.Clear()

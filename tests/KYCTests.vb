@@ -15,18 +15,6 @@ Public Class KYCTests
         Next
     End Sub
 
-    Private Shared Function Open(page As String) As kyc
-        Dim f = UI.Open(Of kyc)()
-        Dim tabs = UI.C(Of TabControl)(f, "TabControl1")
-        tabs.SelectedTab = tabs.TabPages(page)
-        Application.DoEvents()
-        Return f
-    End Function
-
-    Private Shared Function NewPath() As String
-        Return Path.Combine(Path.GetTempPath(), "kyc" & Guid.NewGuid().ToString("N") & ".xlsx")
-    End Function
-
     ''' <summary>The texts of one sheet row, from column A to the last used cell.</summary>
     Private Shared Function RowOf(file As String, row As Integer) As String()
         Using book As New ClosedXML.Excel.XLWorkbook(file)
@@ -38,7 +26,7 @@ Public Class KYCTests
     Public Sub SaveEntersAPendingKYCRecord()
         Seed(("123456789", "1111111111", 2, ""))
         UI.Run(Sub()
-                   Dim f = Open("TabPage1")
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage1")
                    UI.Type(f, "TBB2", "98765432")
                    UI.Type(f, "TBB3", "222222222222")
                    UI.Click(f, "BtnSaveKYC")
@@ -55,7 +43,7 @@ Public Class KYCTests
     Public Sub DeleteRemovesTheSelectedPendingEntry()
         Seed(("123456789", "1111111111", 2, ""), ("987654321", "2222222222", 1, ""))
         UI.Run(Sub()
-                   Dim grid = UI.C(Of DataGridView)(Open("TabPage1"), "DgvKYC")
+                   Dim grid = UI.C(Of DataGridView)(UI.ShowTab(UI.Open(Of kyc)(), "TabPage1"), "DgvKYC")
                    grid.ClearSelection()
                    grid.Rows(0).Selected = True
                    UI.Click(grid.FindForm(), "BtnDeleteKYC")
@@ -68,7 +56,7 @@ Public Class KYCTests
     Public Sub SaveConfigStoresHONameAndCPCAddress()
         Seed()
         UI.Run(Sub()
-                   Dim f = Open("TabPage5")
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage5")
                    UI.Type(f, "TBHO", "Shahjahanpur HO")
                    UI.Type(f, "TBCPC", "CPC Kanpur")
                    UI.Click(f, "btnSaveConfig")
@@ -82,7 +70,7 @@ Public Class KYCTests
     Public Sub ShowDataListsTheEntriesOfTheDateRange()
         Seed(("111111111", "1111111111", 9, ""), ("222222222", "2222222222", 3, "01-01-2025"), ("333333333", "3333333333", 0, ""))
         UI.Run(Sub()
-                   Dim f = Open("TabPage5")
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage5")
                    UI.Type(f, "TBDatefrom", Earlier.ToString("dd-MM-yyyy"))
                    UI.Type(f, "TBDateto", Today)
                    UI.Click(f, "Button10")
@@ -94,9 +82,9 @@ Public Class KYCTests
     <Fact>
     Public Sub GenerateReportStampsTheSentDateAndWritesTheCoveringList()
         Seed(("111111111", "1111111111", 9, ""), ("222222222", "222222222222", 1, ""))
-        Dim file = NewPath()
+        Dim file = Path.Combine(UI.TempDir(), "kyc.xlsx")
         UI.Run(Sub()
-                   Dim f = Open("TabPage5")
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage5")
                    UI.Type(f, "TBDatefrom", Earlier.ToString("dd-MM-yyyy"))
                    UI.Click(f, "Button10")
                    UI.Answer(DialogResult.Yes, file)
@@ -114,9 +102,9 @@ Public Class KYCTests
     <Fact>
     Public Sub ReprintWritesTheListOfASentDate()
         Seed(("111111111", "1111111111", 9, "05-01-2025"), ("222222222", "2222222222", 8, "06-01-2025"), ("333333333", "3333333333", 7, "06-01-2025"))
-        Dim file = NewPath()
+        Dim file = Path.Combine(UI.TempDir(), "kyc.xlsx")
         UI.Run(Sub()
-                   Dim f = Open("TabPage3")
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage3")
                    UI.Type(f, "tbsenton", "06-01-2025")
                    UI.Answer(file)
                    UI.Click(f, "Button6")
@@ -131,7 +119,7 @@ Public Class KYCTests
     Public Sub ShowMasterDataListsAllEntries()
         Seed(("111111111", "1111111111", 9, "05-01-2025"), ("222222222", "2222222222", 1, ""))
         UI.Run(Sub()
-                   Dim f = Open("TabPage3")
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage3")
                    UI.Click(f, "btn87")
                    Assert.Equal(2, UI.C(Of DataGridView)(f, "DgvKYC2").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
                End Sub)
@@ -141,7 +129,7 @@ Public Class KYCTests
     Public Sub SearchReportsTheLatestEntryOfACIFIDOrAccount()
         Seed(("123456789", "1111111111", 9, "05-01-2025"), ("123456789", "2222222222", 1, ""))
         UI.Run(Sub()
-                   Dim f = Open("TabPage3")
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage3")
                    UI.Type(f, "TBcif1", "123456789")
                    UI.Click(f, "BtnCheckKYC")
                    Assert.Contains("Total times sent/entered for CPC: 2", UI.Seen.Last())
@@ -156,10 +144,10 @@ Public Class KYCTests
     <Fact>
     Public Sub ExportMasterDataWritesTheWholeTable()
         Seed(("111111111", "1111111111", 9, "05-01-2025"), ("222222222", "2222222222", 1, ""))
-        Dim file = NewPath()
+        Dim file = Path.Combine(UI.TempDir(), "kyc.xlsx")
         UI.Run(Sub()
                    UI.Answer(file)
-                   UI.Click(Open("TabPage3"), "Button7")
+                   UI.Click(UI.ShowTab(UI.Open(Of kyc)(), "TabPage3"), "Button7")
                    Assert.NotNull(UI.Said("exported successfully"))
                End Sub)
         Assert.Equal({"S.No", "ID", "Entry Date", "Date1", "CIFID", "Account Number", "Sent to HO on", "Remarks"}, RowOf(file, 1))

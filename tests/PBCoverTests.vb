@@ -148,8 +148,7 @@ Public Class PBCoverTests
     ''' <summary>A LOT folder holding the day's REPORT.xlsx: a new account opened at the BO (RICT, code ending N, with its
     ''' DI row) and a cash deposit; SystemConfig points at it as Form2 leaves it.</summary>
     Private Shared Function LotWithReport(boName As String) As String
-        Dim lot = Path.Combine(Path.GetTempPath(), "pb" & Guid.NewGuid().ToString("N"), "LOT")
-        Directory.CreateDirectory(lot)
+        Dim lot = UI.TempDir("LOT")
         Using wb As New ClosedXML.Excel.XLWorkbook()
             Dim ws = wb.AddWorksheet("Sheet1")
             ws.Cell("L3").Value = "Long Book Detailed Report - SDP & AO (Today)"

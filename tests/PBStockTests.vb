@@ -6,17 +6,11 @@ Public Class PBStockTests
                Today, DateTime.Today.ToString("yyyy-MM-dd"), count)
     End Sub
 
-    Private Shared Function Tab(f As Form, index As Integer) As Form
-        UI.C(Of TabControl)(f, "TabControl1").SelectedIndex = index
-        Application.DoEvents()
-        Return f
-    End Function
-
     <Fact>
     Public Sub ReceivingPassbooksAddsThemToTheSb5AndSb5aLedgers()
         UI.FreshDb()
         UI.Run(Sub()
-                   Dim f = Tab(UI.Open(Of PBStock)(), 2)
+                   Dim f = UI.ShowTab(UI.Open(Of PBStock)(), "TabPage3")
                    UI.Type(f, "TB2", "HO Lucknow") : UI.Type(f, "TB3", "INV-7") : UI.Type(f, "TB4", "50")
                    UI.Click(f, "btn87")
                    UI.Type(f, "TB22", "HO Lucknow") : UI.Type(f, "TB33", "INV-8") : UI.Type(f, "TB44", "25")
@@ -41,7 +35,7 @@ Public Class PBStockTests
                    UI.Click(f, "btn26")
                    Assert.NotNull(UI.Said("Passbook already issued for this account number on " & Today))
                    Receipt("Pbstock1", 3)
-                   Tab(f, 1)
+                   UI.ShowTab(f, "TabPage5")
                    UI.Type(f, "CBOffice2", "Rampur BO") : UI.Type(f, "TBacc1", "TD445566")
                    UI.Click(f, "Button10")
                    Dim shown = UI.C(Of DataGridView)(f, "DgvSB5A").Rows(1)
@@ -101,7 +95,7 @@ Public Class PBStockTests
         UI.Sql("INSERT INTO Pbstock (SNo, Date, Date1, NewAccount, Receipt, Balance) VALUES (2, '01-01-2020', '2020-01-01', '0200111', 0, 24)")
         Dim file = Path.Combine(Path.GetTempPath(), "pb" & Guid.NewGuid().ToString("N") & ".xlsx")
         UI.Run(Sub()
-                   Dim f = Tab(UI.Open(Of PBStock)(), 3)
+                   Dim f = UI.ShowTab(UI.Open(Of PBStock)(), "TabPage4")
                    UI.Type(f, "TBFrom", DateTime.Today.AddDays(-3).ToString("dd-MM-yyyy"))
                    UI.Answer(file)
                    UI.Click(f, "Button7")

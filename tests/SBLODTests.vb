@@ -33,10 +33,6 @@ Public Class SBLODTests
         Return New XLWorkbook(file).Worksheet(1)
     End Function
 
-    Private Shared Function TempXlsx() As String
-        Return Path.Combine(Path.GetTempPath(), "sblod-" & Guid.NewGuid().ToString("N") & ".xlsx")
-    End Function
-
     Private Const Office As String = "INSERT INTO SystemConfig ([Key], [Value]) VALUES ('From2', 'Rampur SO'), ('HO', 'Nellore HO')"
 
     <Fact>
@@ -128,7 +124,7 @@ Public Class SBLODTests
     <Fact>
     Public Sub DailyListShowsTheDocumentsOfTheDateAndExportsThem()
         UI.FreshDb()
-        Dim file = TempXlsx()
+        Dim file = Path.Combine(UI.TempDir(), "sblod.xlsx")
         UI.Run(Sub()
                    Dim f = OpenSeeded(Office,
                        "INSERT INTO SilentAcc ([SlNo], [Entry Date], [Account No], [T1]) VALUES ('1', '05-01-2025', '1111111111', 'Original PB'), ('2', '06-01-2025', '9999999999', 'x')",
@@ -185,7 +181,7 @@ Public Class SBLODTests
         UI.FreshDb()
         Dim exports = {("Button23", "Silent Account Register"), ("Button21", "DPB Register"), ("Button22", "Name Change Register"),
                        ("Button11", "Transfer Register"), ("Button35", "Freeze/Unfreeze Register")}
-        Dim files = exports.Select(Function(x) TempXlsx()).ToArray()
+        Dim files = exports.Select(Function(x) Path.Combine(UI.TempDir(), "sblod.xlsx")).ToArray()
         UI.Run(Sub()
                    Dim f = OpenSeeded(Office, "INSERT INTO SilentAcc ([SlNo], [Account No]) VALUES ('1', '1111111111')",
                                       "INSERT INTO DPB ([SlNo], [Account No]) VALUES ('1', '2222222222')",
@@ -273,7 +269,7 @@ Public Class SBLODTests
     <Fact>
     Public Sub AtmRegisterIsExportedToExcel()
         UI.FreshDb()
-        Dim file = TempXlsx()
+        Dim file = Path.Combine(UI.TempDir(), "sblod.xlsx")
         UI.Run(Sub()
                    Dim f = OpenSeeded(Office, Kits, Stock, "UPDATE ATM_Stock_Master SET Status = 'DAMAGED', AccountNo = '1234567890', CIFNo = '987654321', IssuedDate = '02-01-2025', IssuedDate_ISO = '2025-01-02' WHERE KitNo = '00000000101'")
                    UI.Click(f, "Button44")

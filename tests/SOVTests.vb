@@ -1,10 +1,4 @@
 Public Class SOVTests
-    Private Shared Function NewLotFolder() As String
-        Dim lot = Path.Combine(Path.GetTempPath(), "sov" & Guid.NewGuid().ToString("N"), "LOT")
-        Directory.CreateDirectory(lot)
-        Return lot
-    End Function
-
     Private Shared Sub AddSOTrans(sno As Integer, acc As String, valueDate As String)
         UI.Sql("INSERT INTO SOTrans (SNo, [Account No], Scheme, [Tran ID], [Value Date], Deposit, Wdl, [Trans Type]) VALUES (@p0, @p1, 'SB', 'S1', @p2, 100, 0, 'Deposit')", sno, acc, valueDate)
     End Sub
@@ -13,7 +7,7 @@ Public Class SOVTests
     Public Sub SelectLotFolderSavesThePath()
         UI.FreshDb()
         UI.Sql("INSERT INTO BOnamesck ([Facility ID], [Name of the BO]) VALUES ('B1', 'Rampur BO')")
-        Dim lot = NewLotFolder()
+        Dim lot = UI.TempDir("LOT")
         UI.Run(Sub()
                    Dim f = UI.Open(Of SOV)()
                    UI.Answer(lot)
@@ -27,7 +21,7 @@ Public Class SOVTests
     <Fact>
     Public Sub ImportSOReportMergesAndStoresTheDayAndOpensVouchers()
         UI.FreshDb()
-        Dim lot = NewLotFolder()
+        Dim lot = UI.TempDir("LOT")
         UI.Sql("INSERT INTO SystemConfig (Key, Value) VALUES ('LOT', @p0)", lot)
         Using wb As New ClosedXML.Excel.XLWorkbook()
             Dim ws = wb.AddWorksheet("Sheet1")

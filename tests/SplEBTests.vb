@@ -27,13 +27,6 @@ Public Class SplEBTests
                acc, bo, dlt, mdlt)
     End Sub
 
-    Private Shared Function TempFile(name As String, text As String) As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "spleb_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(folder, name), text)
-        Return Path.Combine(folder, name)
-    End Function
-
     ' The newest file matching pattern written since the test started.
     Private Shared Function Written(folder As String, pattern As String, since As DateTime) As String
         Dim found = New DirectoryInfo(folder).GetFiles(pattern).Where(Function(x) x.LastWriteTime >= since).OrderBy(Function(x) x.LastWriteTime).LastOrDefault()
@@ -47,12 +40,6 @@ Public Class SplEBTests
     End Function
 
     ' Brings a tab of the form to the front, as the user does before using its buttons.
-    Private Shared Function Page(f As SplEB, name As String) As SplEB
-        UI.C(Of TabControl)(f, "TabControl1").SelectedTab = UI.C(Of TabPage)(f, name)
-        Application.DoEvents()
-        Return f
-    End Function
-
     Private Shared Function Texts(r As DataRow) As String()
         Return r.ItemArray.Select(Function(v) If(IsDBNull(v), "", CStr(v))).ToArray()
     End Function
@@ -84,7 +71,7 @@ Public Class SplEBTests
         Dim row = Function(acc As String, name As String, bat As String, dlt As String, bo As String)
                       Return String.Join(",", {"1", acc, "SBBAS", name, "CIF1", "", "", "", "", "", "", "", """Near School, Kheri, 262701""", "", bat, dlt, "", "", "", "", "", "", bo})
                   End Function
-        Dim csv = TempFile("LastBalance.csv", String.Join(vbCrLf, {
+        Dim csv = UI.TempFile("LastBalance.csv", String.Join(vbCrLf, {
             "India Post", "Last Balance Report including BO for Scheme Type - SBA", "", "Report Date,15-12-2026", "",
             "Scheme Type,:,SBBAS", "", "Office,:,,,,,Rampur SO",
             "S.No,Account No,Scheme,Name,CIF,a,b,c,d,e,f,g,Address,h,Balance,Balance Date,i,j,k,l,m,n,BO Name",
@@ -136,7 +123,7 @@ Public Class SplEBTests
         Account("0123456789", "Kheri BO")
         Account("0012345678", "Kheri BO", "01/12/2026")
         Account("0111111111", "Kheri BO")
-        Dim csv = TempFile("receipts.csv", "123456789.0,05.12.2026" & vbCrLf & "0012345678,06/12/2026" & vbCrLf & "0555555555,06/12/2026" & vbCrLf & "0111111111,31/02/2026")
+        Dim csv = UI.TempFile("receipts.csv", "123456789.0,05.12.2026" & vbCrLf & "0012345678,06/12/2026" & vbCrLf & "0555555555,06/12/2026" & vbCrLf & "0111111111,31/02/2026")
         UI.Run(Sub()
                    Dim main = UI.Open(Of SplEB)()
                    UI.Click(main, "Button11")
@@ -164,7 +151,7 @@ Public Class SplEBTests
         Dim start = DateTime.Now.AddSeconds(-1)
         Dim pending As ClosedXML.Excel.IXLWorksheet = Nothing
         UI.Run(Sub()
-                   Dim f = Page(UI.Open(Of SplEB)(), "TabPage2")
+                   Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2")
                    UI.Click(f, "btnExportPending")
                    pending = Shown(start)
                    start = DateTime.Now
@@ -192,7 +179,7 @@ Public Class SplEBTests
         Account("0012345670", "Kheri BO", "05/12/2026")
         Account("0022222222", "Bhira BO")
         Dim start = DateTime.Now.AddSeconds(-1)
-        UI.Run(Sub() UI.Click(Page(UI.Open(Of SplEB)(), "TabPage2"), "Button6"))
+        UI.Run(Sub() UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2"), "Button6"))
         Dim letter = File.ReadAllText(Written(Path.Combine(UI.Dir, "Letters"), "IP_Consolidated_Report_*.doc", start)).Replace(vbCr, "")
         Assert.Contains("Inspector of Posts<br />Rampur Sub Division", letter)
         Assert.Contains("<td>BHIRA BO</td>" & vbLf & "<td class='center'>1</td>", letter)
@@ -208,14 +195,14 @@ Public Class SplEBTests
         Account("0123456789", "Bhira BO")
         Account("0099999999", "Kheri BO", "05/12/2026")
         Dim head = "Transaction Inquiry Report" & vbCrLf & "Delivery Channel : SDP" & vbCrLf & "GL SbHead Code : "
-        Dim sb = TempFile("sb.txt", head & "30001" & vbCrLf &
+        Dim sb = UI.TempFile("sb.txt", head & "30001" & vbCrLf &
                           "02-12-2026 M1234567/ 1/T 0012345678 /INR  BY CASH  1,500.00" & vbCrLf &
                           "05-12-2026 M1234568/ 1/T 0012345678 /INR  BY CASH  2,000.00" & vbCrLf &
                           "05-12-2026 M1234569/ 1/T 0099999999 /INR  BY CASH  900.00" & vbCrLf &
                           "05-12-2026 M1234570/ 1/T 2000000001 /INR  BY CASH  900.00")
-        Dim ssa = TempFile("ssa.txt", head & "30042" & vbCrLf & "03-12-2026 M2234567/ 1/T 0123456789 /INR  BY CASH  700.00")
+        Dim ssa = UI.TempFile("ssa.txt", head & "30042" & vbCrLf & "03-12-2026 M2234567/ 1/T 0123456789 /INR  BY CASH  700.00")
         UI.Run(Sub()
-                   Dim f = Page(UI.Open(Of SplEB)(), "TabPage2")
+                   Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2")
                    UI.Answer(sb)
                    UI.Click(f, "btnImportTrans")
                    UI.Answer(ssa)
@@ -239,7 +226,7 @@ Public Class SplEBTests
         Staged("0012345678", "Kheri BO", "05-12-2026", "05-12-2026")
         Staged("0123456789", "Bhira BO", "03-12-2026", "03-12-2026")
         Dim start = DateTime.Now.AddSeconds(-1)
-        UI.Run(Sub() UI.Click(Page(UI.Open(Of SplEB)(), "TabPage2"), "Button3"))
+        UI.Run(Sub() UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2"), "Button3"))
         Dim text As String
         Using doc = WordprocessingDocument.Open(Written(Path.GetTempPath(), "Office_Wise_Transaction_Report_*.docx", start), False)
             text = doc.MainDocumentPart.Document.Body.InnerText
@@ -257,7 +244,7 @@ Public Class SplEBTests
         Next
         Staged("0012345678", "Kheri BO", "01-12-2026", "05-12-2026")
         Dim start = DateTime.Now.AddSeconds(-1)
-        UI.Run(Sub() UI.Click(Page(UI.Open(Of SplEB)(), "TabPage2"), "btnGenerateLetters"))
+        UI.Run(Sub() UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2"), "btnGenerateLetters"))
         Assert.NotNull(UI.Said("1 letters generated"))
         Dim letters = Path.Combine(UI.Dir, "Letters")
         Dim rtb As New RichTextBox
@@ -287,7 +274,7 @@ Public Class SplEBTests
                                        g.Rows(0).Cells("BAT").Value = "3500"
                                        d.BeginInvoke(New Action(Sub() UI.Click(d, "btnSaveCorrections")))
                                    End Sub, Action(Of Form)))
-                   UI.Click(Page(UI.Open(Of SplEB)(), "TabPage2"), "btnGenerateLetters")
+                   UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2"), "btnGenerateLetters")
                    Assert.NotNull(UI.Said("corrections saved"))
                    Assert.NotNull(UI.Said("1 letters generated"))
                End Sub)
@@ -301,7 +288,7 @@ Public Class SplEBTests
         Staged("0012345678", "Kheri BO", "05-12-2026", "05-12-2026")
         Staged("0123456789", "Bhira BO", "03-12-2026", "03-12-2026")
         UI.Run(Sub()
-                   Dim f = Page(UI.Open(Of SplEB)(), "TabPage2")
+                   Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2")
                    UI.Click(f, "btnGenerateSplErrorBook")
                    Assert.NotNull(UI.Said("Please generate letters first."))
                    UI.Sql("INSERT INTO SplErrorBook (LRStatus) VALUES (@p0)", Today)
@@ -320,7 +307,7 @@ Public Class SplEBTests
         UI.Sql("INSERT INTO SplErrorBook (LRStatus) VALUES (@p0)", Today)
         UI.Sql("INSERT INTO SplErrorBook (AccountNo, BOName, DLT, [Date of Call]) VALUES ('0012345678', 'Kheri BO', '05-12-2026', @p0), ('0123456789', 'Bhira BO', '03-12-2026', @p0)", Today)
         UI.Run(Sub()
-                   Dim f = Page(UI.Open(Of SplEB)(), "TabPage4")
+                   Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage4")
                    Dim g = UI.C(Of DataGridView)(f, "dgvErrors")
                    UI.Click(f, "btnSave")
                    Assert.NotNull(UI.Said("Save Blocked!"))
@@ -342,7 +329,7 @@ Public Class SplEBTests
         UI.Sql("INSERT INTO SplErrorBook (LRStatus) VALUES (@p0)", Today)
         UI.Sql("INSERT INTO SplErrorBook (AccountNo, BOName, DLT, [Date of Call], [RL NO sent to Depositor]) VALUES ('0012345678', 'Kheri BO', '05-12-2026', @p0, 'RL123IN')", Today)
         Dim start = DateTime.Now.AddSeconds(-1)
-        UI.Run(Sub() UI.Click(Page(UI.Open(Of SplEB)(), "TabPage4"), "Button9"))
+        UI.Run(Sub() UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage4"), "Button9"))
         Dim sheet = Shown(start)
         Assert.Equal({"Branch Office", "Account No", "DLT", "Date of Call", "RL Number"}, Enumerable.Range(1, 5).Select(Function(c) sheet.Cell(1, c).GetString()))
         Assert.Equal({"Kheri BO", "0012345678", "05-12-2026", Today, "RL123IN"}, Enumerable.Range(1, 5).Select(Function(c) sheet.Cell(2, c).GetString()))
@@ -357,7 +344,7 @@ Public Class SplEBTests
         Account("0123456789", "Bhira BO")
         Dim start = DateTime.Now.AddSeconds(-1)
         UI.Run(Sub()
-                   Dim f = Page(UI.Open(Of SplEB)(), "TabPage3")
+                   Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage3")
                    UI.Click(f, "Button2")
                    Assert.NotNull(UI.Said("2 records loaded"))
                    Assert.Equal("Total Live Accounts : 2", UI.C(Of Label)(f, "lblLiveAccounts").Text)
@@ -377,7 +364,7 @@ Public Class SplEBTests
         Account("0012345678", "Kheri BO")
         Staged("0012345678", "Kheri BO", "05-12-2026", "05-12-2026")
         UI.Run(Sub()
-                   Dim f = Page(UI.Open(Of SplEB)(), "TabPage3")
+                   Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage3")
                    UI.Answer("secret")
                    UI.Click(f, "Button1")
                    Assert.NotNull(UI.Said("Authorization Failed"))
