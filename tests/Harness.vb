@@ -68,6 +68,8 @@ Public Module UI
     ''' <summary>Runs body on an STA thread of its own with a dialog watcher; rethrows what it threw.</summary>
     Public Sub Run(body As Action)
         Seen.Clear() : Answers.Clear() : Handled.Clear()
+        ' Mono's file dialogs fall back to the Desktop folder, which every Windows profile has.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         Dim err As Exception = Nothing
         Dim t As New Thread(Sub()
                                 Dim watcher As New Windows.Forms.Timer With {.Interval = 50}
@@ -85,7 +87,11 @@ Public Module UI
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
-        If Not t.Join(TimeSpan.FromMinutes(1)) Then t.Abort() : Throw New TimeoutException("test body hung; dialogs: " & String.Join(" | ", Seen))
+        If Not t.Join(TimeSpan.FromMinutes(1)) Then
+            ' A UI thread stuck in a modal loop cannot be aborted under Mono: end the run rather than hang it.
+            Console.Error.WriteLine("test body hung; dialogs: " & String.Join(" | ", Seen))
+            Environment.Exit(1)
+        End If
         If err IsNot Nothing Then Throw New Exception(err.Message & " (dialogs: " & String.Join(" | ", Seen) & ")", err)
     End Sub
 
@@ -125,7 +131,7 @@ Public Module UI
         busy = True
         Try
             For Each f In Application.OpenForms.Cast(Of Form).ToList()
-                If Not f.Modal OrElse f.IsDisposed OrElse Handled.Contains(f) Then Continue For
+                If Not f.Modal OrElse Not f.Visible OrElse f.IsDisposed OrElse Handled.Contains(f) Then Continue For
                 Handled.Add(f)
                 Dim typeName = f.GetType().Name
                 If typeName = "MessageBoxForm" Then
@@ -143,7 +149,9 @@ Public Module UI
                         f.DialogResult = DialogResult.Cancel
                     ElseIf TypeOf owner Is FileDialog Then
                         DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(owner), ComboBox).Text = answer
-                        DirectCast(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(owner), Button).PerformClick()
+                        ' Clicked after this tick: the click may open a box of its own, which a later tick answers.
+                        Dim save = DirectCast(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(owner), Button)
+                        f.BeginInvoke(New Action(AddressOf save.PerformClick))
                     Else
                         GetType(FolderBrowserDialog).GetField("selectedPath", Flags).SetValue(owner, answer)
                         f.DialogResult = DialogResult.OK
@@ -158,7 +166,8 @@ Public Module UI
                         f.DialogResult = DialogResult.OK
                     End If
                 ElseIf Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is Action(Of Form) Then
-                    DirectCast(Answers.Dequeue(), Action(Of Form))(f)
+                    Dim act = DirectCast(Answers.Dequeue(), Action(Of Form))
+                    f.BeginInvoke(Sub() act(f))
                 End If
             Next
         Finally
