@@ -175,3 +175,40 @@ Public Module UI
         End Try
     End Sub
 End Module
+
+''' <summary>Reads back what the CUPS printer PDF printed: each job lands as a PDF in ~/PDF.</summary>
+Friend Module Printed
+    Public Function Text(pdf As String) As String
+        Return Run("pdftotext", "-layout """ & pdf & """ -")
+    End Function
+
+    Public Function Pages(pdf As String) As Integer
+        Return CInt(System.Text.RegularExpressions.Regex.Match(Run("pdfinfo", """" & pdf & """"), "Pages:\s+(\d+)").Groups(1).Value)
+    End Function
+
+    Public Function Images(pdf As String) As Integer
+        Return Run("pdfimages", "-list """ & pdf & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length - 2
+    End Function
+
+    ''' <summary>The first PDF written since the given time whose text holds mark; waits up to 30 seconds for it.</summary>
+    Public Function WaitFor(mark As String, since As DateTime) As String
+        Dim folder = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        For i = 1 To 60
+            If Directory.Exists(folder) Then
+                For Each pdf In Directory.GetFiles(folder, "*.pdf").Where(Function(p) File.GetLastWriteTime(p) >= since.AddSeconds(-1)).OrderBy(Function(p) File.GetLastWriteTime(p))
+                    If Text(pdf).Contains(mark) Then Return pdf
+                Next
+            End If
+            Threading.Thread.Sleep(500)
+        Next
+        Throw New Exception("nothing printed holding " & mark)
+    End Function
+
+    Private Function Run(exe As String, args As String) As String
+        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim out = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return out
+        End Using
+    End Function
+End Module

@@ -5,34 +5,12 @@ Public Class PBCoverTests
         UI.Sql("INSERT INTO BOnamesck ([Facility ID], [Name of the BO], [Office Type]) VALUES ('BO21309111001', 'Rampur BO', 'BO')")
     End Sub
 
-    ''' <summary>Waits for the PDF the printer writes to ~/PDF (one not in before) that shows account, and returns its
-    ''' text; other programs may print to the same folder meanwhile.</summary>
-    Private Shared Function Printed(before As String(), account As String) As String
-        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        For i = 1 To 60
-            Threading.Thread.Sleep(250)
-            For Each pdf In Directory.GetFiles(dir, "*.pdf").Except(before)
-                Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim text = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                If text.Contains(account) Then Return text
-            Next
-        Next
-        Return ""
-    End Function
-
-    Private Shared Function PdfsNow() As String()
-        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Directory.CreateDirectory(dir)
-        Return Directory.GetFiles(dir, "*.pdf")
-    End Function
-
     <Fact>
     Public Sub PrintingAnSb5CoverRecordsTheIssueInTheStockLedger()
         UI.FreshDb()
         Office()
         UI.Sql("INSERT INTO Pbstock (SNo, Date, Date1, Receipt, Balance) VALUES (1, @p0, @p1, 25, 25)", Today, DateTime.Today.ToString("yyyy-MM-dd"))
-        Dim before = PdfsNow()
+        Dim since = DateTime.Now
         Dim shownInStock As Boolean
         UI.Run(Sub()
                    Dim f = UI.Open(Of PBCover)()
@@ -43,7 +21,7 @@ Public Class PBCoverTests
                    Dim stock = Application.OpenForms.OfType(Of PBStock)().Single()
                    shownInStock = UI.C(Of DataGridView)(stock, "DgvSB5").Rows.Cast(Of DataGridViewRow).Any(Function(r) Convert.ToString(r.Cells("NewAccount").Value) = "020012345678")
                End Sub)
-        Dim text = Printed(before, "020012345678")
+        Dim text = Printed.Text(Printed.WaitFor("020012345678", since))
         Assert.Contains("Rampur BO", text)
         Assert.Contains("SB" & vbLf, text)
         Dim issue = UI.Sql("SELECT OfficeName, Scheme, Balance FROM Pbstock WHERE NewAccount = '020012345678'").Rows(0)
@@ -56,7 +34,7 @@ Public Class PBCoverTests
         UI.FreshDb()
         Office()
         UI.Sql("INSERT INTO Pbstock1 (SNo, Date, Date1, Receipt, Balance) VALUES (1, @p0, @p1, 10, 10)", Today, DateTime.Today.ToString("yyyy-MM-dd"))
-        Dim before = PdfsNow()
+        Dim since = DateTime.Now
         UI.Run(Sub()
                    Dim f = UI.Open(Of PBCover)()
                    UI.C(Of ComboBox)(f, "TBsch1").SelectedItem = "NSC"
@@ -64,7 +42,7 @@ Public Class PBCoverTests
                    UI.Click(f, "Button2")
                    Assert.NotNull(UI.Said("Passbook stock saved successfully"))
                End Sub)
-        Dim text = Printed(before, "NSC998877")
+        Dim text = Printed.Text(Printed.WaitFor("NSC998877", since))
         Assert.Contains("NSC" & vbLf, text)
         Assert.Equal(9L, UI.Sql("SELECT Balance FROM Pbstock1 WHERE NewAccount = 'NSC998877' AND Scheme = 'NSC'").Rows(0)(0))
     End Sub
