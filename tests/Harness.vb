@@ -65,6 +65,20 @@ Public Module UI
         Return f
     End Function
 
+    ''' <summary>Where the Excel stand-in writes the workbooks the code shows to the user (Visible = True).</summary>
+    Public ReadOnly Property ExcelShown As String
+        Get
+            Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "ExcelOutput")
+        End Get
+    End Property
+
+    ''' <summary>The newest file matching pattern written in folder since the given time; fails when there is none.</summary>
+    Public Function Written(folder As String, pattern As String, since As DateTime) As String
+        Dim found = New DirectoryInfo(folder).GetFiles(pattern).Where(Function(x) x.LastWriteTime >= since).OrderBy(Function(x) x.LastWriteTime).LastOrDefault()
+        Assert.True(found IsNot Nothing, "no " & pattern & " written in " & folder)
+        Return found.FullName
+    End Function
+
     ''' <summary>Runs body on an STA thread of its own with a dialog watcher; rethrows what it threw.</summary>
     Public Sub Run(body As Action)
         Seen.Clear() : Answers.Clear() : Handled.Clear()

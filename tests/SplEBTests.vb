@@ -27,19 +27,10 @@ Public Class SplEBTests
                acc, bo, dlt, mdlt)
     End Sub
 
-    ' The newest file matching pattern written since the test started.
-    Private Shared Function Written(folder As String, pattern As String, since As DateTime) As String
-        Dim found = New DirectoryInfo(folder).GetFiles(pattern).Where(Function(x) x.LastWriteTime >= since).OrderBy(Function(x) x.LastWriteTime).LastOrDefault()
-        Assert.True(found IsNot Nothing, "no " & pattern & " written in " & folder)
-        Return found.FullName
-    End Function
-
     Private Shared Function Shown(since As DateTime) As ClosedXML.Excel.IXLWorksheet
-        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "ExcelOutput")
-        Return New ClosedXML.Excel.XLWorkbook(Written(folder, "*.xlsx", since)).Worksheet(1)
+        Return New ClosedXML.Excel.XLWorkbook(UI.Written(UI.ExcelShown, "*.xlsx", since)).Worksheet(1)
     End Function
 
-    ' Brings a tab of the form to the front, as the user does before using its buttons.
     Private Shared Function Texts(r As DataRow) As String()
         Return r.ItemArray.Select(Function(v) If(IsDBNull(v), "", CStr(v))).ToArray()
     End Function
@@ -180,7 +171,7 @@ Public Class SplEBTests
         Account("0022222222", "Bhira BO")
         Dim start = DateTime.Now.AddSeconds(-1)
         UI.Run(Sub() UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2"), "Button6"))
-        Dim letter = File.ReadAllText(Written(Path.Combine(UI.Dir, "Letters"), "IP_Consolidated_Report_*.doc", start)).Replace(vbCr, "")
+        Dim letter = File.ReadAllText(UI.Written(Path.Combine(UI.Dir, "Letters"), "IP_Consolidated_Report_*.doc", start)).Replace(vbCr, "")
         Assert.Contains("Inspector of Posts<br />Rampur Sub Division", letter)
         Assert.Contains("<td>BHIRA BO</td>" & vbLf & "<td class='center'>1</td>", letter)
         Assert.Contains("<td>KHERI BO</td>" & vbLf & "<td class='center'>2</td>", letter)
@@ -228,7 +219,7 @@ Public Class SplEBTests
         Dim start = DateTime.Now.AddSeconds(-1)
         UI.Run(Sub() UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2"), "Button3"))
         Dim text As String
-        Using doc = WordprocessingDocument.Open(Written(Path.GetTempPath(), "Office_Wise_Transaction_Report_*.docx", start), False)
+        Using doc = WordprocessingDocument.Open(UI.Written(Path.GetTempPath(), "Office_Wise_Transaction_Report_*.docx", start), False)
             text = doc.MainDocumentPart.Document.Body.InnerText
         End Using
         Assert.Contains("made at Bhira BO.S.No.Account NoNameAddressTrans CountDLT10123456789Depositor 0123456789262701203-12-2026", text)
@@ -248,13 +239,13 @@ Public Class SplEBTests
         Assert.NotNull(UI.Said("1 letters generated"))
         Dim letters = Path.Combine(UI.Dir, "Letters")
         Dim rtb As New RichTextBox
-        rtb.LoadFile(Written(letters, "Letters to depositors_*.rtf", start))
+        rtb.LoadFile(UI.Written(letters, "Letters to depositors_*.rtf", start))
         Assert.Contains("Rampur SO - 262701", rtb.Text)
         Assert.Contains("Savings Account No. 0012345678", rtb.Text)
         Assert.Contains("Rs. 2000 in the above account on 05-12-2026, and a balance of Rs. 1500", rtb.Text)
         Assert.Contains("Sub Postmaster", rtb.Text)
         Assert.Equal({"AccountNo,BOName,Name,Address", "=""0012345678"",""Kheri BO"",""Depositor 0012345678"",""Near School, Kheri, 262701"""},
-                     File.ReadAllLines(Written(letters, "Bulk_Booking_Data_*.csv", start)))
+                     File.ReadAllLines(UI.Written(letters, "Bulk_Booking_Data_*.csv", start)))
         Assert.Equal(Today, UI.Sql("SELECT LRStatus FROM SplErrorBook").Rows(0)(0))
     End Sub
 
