@@ -357,13 +357,8 @@ Public Class BOHVWU
         LoadPendingHVW()
     End Sub
 
-    ''' <summary>
-    ''' Sets Reminder1 for a memo range on one Date of Memo taken from TBB2. Only the memo date is
-    ''' parsed here; reminderDate is stored as passed.
-    ''' </summary>
-    Private Sub UpdateReminder1(startMemo As Integer, endMemo As Integer, reminderDate As String)
-        'Chnaged to reminder1 to update based on memo date to handle the repeat memo numbers issue
-
+    ''' <summary>True when TBB2 holds a Date of Memo in DD-MM-YYYY; otherwise says so and selects it.</summary>
+    Private Function MemoDateValid() As Boolean
         Dim dateVal As DateTime
         ' Add date validation here
         If Not DateTime.TryParseExact(TBB2.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, dateVal) Then
@@ -371,8 +366,19 @@ Public Class BOHVWU
                             "Invalid Date", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             TBB2.Focus()
             TBB2.SelectAll()
-            Return
+            Return False
         End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Sets Reminder1 for a memo range on one Date of Memo taken from TBB2. Only the memo date is
+    ''' parsed here; reminderDate is stored as passed.
+    ''' </summary>
+    Private Sub UpdateReminder1(startMemo As Integer, endMemo As Integer, reminderDate As String)
+        'Chnaged to reminder1 to update based on memo date to handle the repeat memo numbers issue
+
+        If Not MemoDateValid() Then Return
 
         Dim dbFile As String = Path.Combine(Application.StartupPath, "SOLLAZA.db")
         Dim connStr As String = $"Data Source={dbFile};Version=3;"
@@ -425,21 +431,22 @@ Public Class BOHVWU
     End Sub
 
     ''' <summary>
-    ''' Sets Reminder2 by memo number range alone, with no Date of Memo condition, so a repeated
-    ''' memo number gets the date under every memo date in the range.
+    ''' Sets Reminder2 for a memo range on one Date of Memo taken from TBB2, as Reminder1 does.
     ''' </summary>
     Private Sub UpdateReminder2(startMemo As Integer, endMemo As Integer, reminderDate As String)
+        If Not MemoDateValid() Then Return
         Dim dbFile As String = Path.Combine(Application.StartupPath, "SOLLAZA.db")
         Dim connStr As String = $"Data Source={dbFile};Version=3;"
         Try
             Using conn As New SQLiteConnection(connStr)
                 conn.Open()
                 Dim query As String = "UPDATE BOHVW SET [Reminder2] = @reminderDate " &
-                                      "WHERE CAST([Memo No] AS INTEGER) BETWEEN @start AND @end"
+                                      "WHERE CAST([Memo No] AS INTEGER) BETWEEN @start AND @end AND [Date of Memo]=@MemoDate"
                 Using cmd As New SQLiteCommand(query, conn)
                     cmd.Parameters.AddWithValue("@reminderDate", reminderDate)
                     cmd.Parameters.AddWithValue("@start", startMemo)
                     cmd.Parameters.AddWithValue("@end", endMemo)
+                    cmd.Parameters.AddWithValue("@MemoDate", TBB2.Text.Trim())
                     Dim rowsAffected As Integer = cmd.ExecuteNonQuery()
                     If rowsAffected > 0 Then
                         MessageBox.Show($"{rowsAffected} record(s) updated with Reminder2 date.", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -456,8 +463,7 @@ Public Class BOHVWU
 
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
-        ' Uses the same fields as Reminder1 (TB3, TB4, TBdate1); the memo date in TBB2 plays no
-        ' part here.
+        ' Uses the same fields as Reminder1 (TB3, TB4, TBdate1, and the memo date in TBB2).
         If String.IsNullOrEmpty(TB3.Text) Or String.IsNullOrEmpty(TBdate1.Text) Then
             MessageBox.Show("Please enter From Memo (TB5) and Reminder2 Date (TBdate2).", "Input Required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub

@@ -195,7 +195,7 @@ Partial Public Class BOPRR
                 ' SB28 rows for the office, no previous book exists, and the new book may start at
                 ' any receipt number from 1 to the maximum.
                 Using prevCmd As New SQLiteCommand(
-        "SELECT BookNo,PRNo FROM BOPR WHERE PRType=@PRType AND BOName=@BOName ORDER BY Date DESC, PRNo DESC LIMIT 1", Conn)
+        "SELECT BookNo,PRNo FROM BOPR WHERE PRType=@PRType AND BOName=@BOName ORDER BY substr(Date,7,4)||'-'||substr(Date,4,2)||'-'||substr(Date,1,2) DESC, PRNo DESC LIMIT 1", Conn)
 
                     prevCmd.Parameters.AddWithValue("@PRType", "SB28")
                     prevCmd.Parameters.AddWithValue("@BOName", CBOffice2.Text.Trim)
@@ -475,7 +475,7 @@ Partial Public Class BOPRR
                 Dim prevExists As Boolean = False
 
                 Using prevCmd As New SQLiteCommand(
-        "SELECT BookNo,PRNo FROM BOPR WHERE PRType=@PRType AND BOName=@BOName ORDER BY Date DESC, PRNo DESC LIMIT 1", Conn)
+        "SELECT BookNo,PRNo FROM BOPR WHERE PRType=@PRType AND BOName=@BOName ORDER BY substr(Date,7,4)||'-'||substr(Date,4,2)||'-'||substr(Date,1,2) DESC, PRNo DESC LIMIT 1", Conn)
 
                     prevCmd.Parameters.AddWithValue("@PRType", "MS87")
                     prevCmd.Parameters.AddWithValue("@BOName", CBOffice3.Text.Trim)

@@ -15,6 +15,7 @@ Partial Public Class BOPRR
                 End Using
             End Using
 
+            DataGridView2.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             DataGridView2.DataSource = dt
 
             With DataGridView2

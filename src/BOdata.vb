@@ -46,6 +46,7 @@ Public Class BOdata
 
                 ' Without Clear, each Fill would append another copy of the rows. Button3_Click
                 ' calls LoadData twice in a row.
+                dgvOffices.DataSource = Nothing
                 dt.Clear()
                 adapter.Fill(dt)
                 dgvOffices.DataSource = dt

@@ -46,7 +46,7 @@ Public Class Form1
         End If
         ' Single-instance pattern, repeated by the other module buttons: an already open form is
         ' restored if minimized and brought forward instead of a second copy being created.
-        Dim existingForm2 As Form2 = Application.OpenForms.OfType(Of Form2).FirstOrDefault
+        Dim existingForm2 As Form2 = Application.OpenForms.OfType(Of Form2).FirstOrDefault(Function(f) Not f.IsDisposed)
         If existingForm2 IsNot Nothing Then
             If existingForm2.WindowState = FormWindowState.Minimized Then
                 existingForm2.WindowState = FormWindowState.Normal
@@ -93,7 +93,7 @@ Public Class Form1
             End Try
         End Using
 
-        Dim existingBOHVW As BOHVW = Application.OpenForms.OfType(Of BOHVW).FirstOrDefault
+        Dim existingBOHVW As BOHVW = Application.OpenForms.OfType(Of BOHVW).FirstOrDefault(Function(f) Not f.IsDisposed)
         If existingBOHVW IsNot Nothing Then
             If existingBOHVW.WindowState = FormWindowState.Minimized Then
                 existingBOHVW.WindowState = FormWindowState.Normal
@@ -472,7 +472,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
-        Dim existingOR As Ordinary = Application.OpenForms.OfType(Of Ordinary).FirstOrDefault
+        Dim existingOR As Ordinary = Application.OpenForms.OfType(Of Ordinary).FirstOrDefault(Function(f) Not f.IsDisposed)
         If existingOR IsNot Nothing Then
             If existingOR.WindowState = FormWindowState.Minimized Then
                 existingOR.WindowState = FormWindowState.Normal

@@ -13,7 +13,7 @@ Public Class HelpVC
             "1. Click 'Select LOT Folder' and choose the folder where the day's reports are saved. The folder is remembered.",
             "2. Download the 'Long Book Detailed Report - SDP & AO' (Today or Previous Day) in Excel and save it in the LOT folder as REPORT or REPORTMIS (.xls or .xlsx). Any other report gives 'Report mismatch'.",
             "3. Click 'Get BO Transactions'. The transactions of the report date are stored; importing the same date again replaces them.",
-            "4. If new offices are found, the office list opens: enter their names, save, and then click 'Show BO Transactions'.",
+            "4. If new offices are found, the office list opens: enter their names and save. Then click 'Get BO Transactions' again: the report is imported once more and the vouchers show the office names.",
             "5. The voucher page shows one voucher at a time. Check it against the paper voucher and press Enter for the next one.",
             "6. Close the voucher page before importing again.",
             "7. To check an earlier day, enter its date in DD-MM-YYYY and click 'Fetch Old Trascation data'.",

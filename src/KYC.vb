@@ -406,6 +406,7 @@ Public Class kyc
                 Next
 
                 ' Set DataGridView properties
+                DgvKYC.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
                 DgvKYC.DataSource = dt
 
                 ' Set display order (move S.No to first column)
@@ -620,6 +621,7 @@ Public Class kyc
                 Next
 
                 ' Set DataGridView properties
+                DgvKYC1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
                 DgvKYC1.DataSource = dt
 
                 ' Set display order (move S.No to first column)
@@ -1163,6 +1165,7 @@ Public Class kyc
                 Next
 
                 ' Set DataGridView properties
+                DgvKYC2.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
                 DgvKYC2.DataSource = dt
 
                 ' Set display order (move S.No to first column)

@@ -489,11 +489,11 @@ Partial Public Class PBCover
                                                 "    '' AS [NomNo], " &
                                                 "    '' AS [AcctNo], " &
                                                 "    CASE " &
-                                                "        WHEN UPPER(SUBSTR(T.[Trans Type], 1, 2)) = 'SB' THEN 'SB' " &
-                                                "        WHEN UPPER(SUBSTR(T.[Trans Type], 1, 2)) = 'RD' THEN 'RD' " &
-                                                "        WHEN UPPER(SUBSTR(T.[Trans Type], 1, 2)) = 'SS' THEN 'SSA' " &
-                                                "        WHEN UPPER(SUBSTR(T.[Trans Type], 1, 2)) = 'TD' THEN 'TD' " &
-                                                "        ELSE COALESCE(T.[Trans Type], '') " &
+                                                "        WHEN UPPER(SUBSTR(T.[Scheme], 1, 2)) = 'SB' THEN 'SB' " &
+                                                "        WHEN UPPER(SUBSTR(T.[Scheme], 1, 2)) = 'RD' THEN 'RD' " &
+                                                "        WHEN UPPER(SUBSTR(T.[Scheme], 1, 2)) = 'SS' THEN 'SSA' " &
+                                                "        WHEN UPPER(SUBSTR(T.[Scheme], 1, 2)) = 'TD' THEN 'TD' " &
+                                                "        ELSE COALESCE(T.[Scheme], '') " &
                                                 "    END AS [Remarks], " &
                                                 "    COALESCE(T.[Value Date], '') AS [Date] " &
                                                 "FROM [BOnewacc] T " &

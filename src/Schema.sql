@@ -29,6 +29,17 @@ CREATE TABLE IF NOT EXISTS OfficeMaster (
     pincode TEXT
 );
 
+-- Placeholder offices, put in only while OfficeMaster is empty (a new SOLLAZA.db): one sample pincode
+-- with one SO and three BOs, so that Office Configuration's Fetch works on a new install.
+-- An office replaces them with its own rows (see README).
+INSERT INTO OfficeMaster (fid, facilitydesc, ftype, pincode)
+SELECT * FROM (VALUES
+    ('PO12345600000', 'Sample SO', 'SO', '123456'),
+    ('BO12345600001', 'Sample One BO', 'BO', '123456'),
+    ('BO12345600002', 'Sample Two BO', 'BO', '123456'),
+    ('BO12345600003', 'Sample Three BO', 'BO', '123456'))
+WHERE NOT EXISTS (SELECT 1 FROM OfficeMaster);
+
 -- Vouchers
 CREATE TABLE IF NOT EXISTS BOTrans (
     [SNo] INTEGER,

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Creates the tables of SOLLAZA.db that no form creates itself, from Schema.sql in the program
-''' folder. Every statement there is CREATE TABLE IF NOT EXISTS, so a new SOLLAZA.db gets empty
-''' tables and an existing one keeps its tables and rows.
+''' folder. Its tables are CREATE TABLE IF NOT EXISTS, so a new SOLLAZA.db gets empty tables (and
+''' OfficeMaster its placeholder offices) and an existing one keeps its tables and rows.
 ''' </summary>
 Public Module Schema
     Public Sub Apply()

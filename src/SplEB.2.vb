@@ -12,6 +12,22 @@ Imports System.Data
 Partial Public Class SplEB
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>Fills activeAccounts with the accounts of MasterTable, which receipt entry checks.</summary>
+    Private Sub LoadActiveAccounts()
+        activeAccounts.Clear()
+        Try
+            Using cmd As New SQLiteCommand("SELECT AccountNo FROM MasterTable", conn)
+                Using r As SQLiteDataReader = cmd.ExecuteReader()
+                    While r.Read()
+                        activeAccounts.Add(r("AccountNo").ToString())
+                    End While
+                End Using
+            End Using
+        Catch ex As Exception
+            ' Silently fail/skip the data load
+        End Try
+    End Sub
+
     Private Sub SplEB_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Dim dbPath As String = Path.Combine(Application.StartupPath, "SOLLAZA.db")
@@ -44,18 +60,7 @@ Partial Public Class SplEB
             CBFY.Visible = False
             btnSaveFY.Visible = False
             txtWorkingFY.ReadOnly = True
-            activeAccounts.Clear()
-            Try
-                Using cmd As New SQLiteCommand("SELECT AccountNo FROM MasterTable", conn)
-                    Using r As SQLiteDataReader = cmd.ExecuteReader()
-                        While r.Read()
-                            activeAccounts.Add(r("AccountNo").ToString())
-                        End While
-                    End Using
-                End Using
-            Catch ex As Exception
-                ' Silently fail/skip the data load
-            End Try
+            LoadActiveAccounts()
         Else
             CBFY.Visible = True
             btnSaveFY.Visible = True
@@ -538,6 +543,7 @@ Partial Public Class SplEB
                 Application.DoEvents()
 
                 ProcessMasterSync(schemeName)
+                LoadActiveAccounts()
 
                 ProgressBar1.Value = 0
                 ProgressBar1.Visible = False

@@ -15,8 +15,8 @@ Partial Public Class SplEB
         ' 1. Clear the cached table
         dtErrors.Clear()
 
-        ' 2. Pull all rows out of the SQLite database
-        Dim query As String = "SELECT BOName, AccountNo, DLT, [Date of Call], [RL NO sent to Depositor], [Date Receipt of PB] FROM SplErrorBook"
+        ' 2. Pull the account rows out of the SQLite database (the letters' run-date row holds no account)
+        Dim query As String = "SELECT BOName, AccountNo, DLT, [Date of Call], [RL NO sent to Depositor], [Date Receipt of PB] FROM SplErrorBook WHERE AccountNo IS NOT NULL"
 
         Try
             Using con As New SQLiteConnection(conStr)

@@ -121,7 +121,7 @@ Partial Public Class SplEB
             With xlWS
                 With .Range(.Cells(currentSheetRow, 1), .Cells(currentSheetRow, 15))
                     .Merge()
-                    .Value = "List of PBs not received for interest posting from " & boName & " BO"
+                    .Value = "List of PBs " & If(isReceived, "", "not ") & "received for interest posting from " & boName & " BO"
                     .Font.Bold = True
                     .HorizontalAlignment = -4108 ' Center
                 End With

@@ -36,7 +36,7 @@ Public Class BOHVWUTests
     End Sub
 
     <Fact>
-    Public Sub Reminder1ForAMemoDateAndReminder2ByMemoNumber()
+    Public Sub Reminder1AndReminder2ForAMemoDate()
         UI.FreshDb()
         BOHVWTests.Memo(1, "1", "0111111111", "01-05-2025") : BOHVWTests.Memo(2, "1", "0222222222", "02-05-2025")
         UI.Run(Sub()
@@ -47,7 +47,7 @@ Public Class BOHVWUTests
                    UI.Click(f, "Button6")
                End Sub)
         Assert.Equal({"20-05-2025", ""}, Col("Reminder1"))
-        Assert.Equal({"30-05-2025", "30-05-2025"}, Col("Reminder2"))
+        Assert.Equal({"30-05-2025", ""}, Col("Reminder2"))
     End Sub
 
     <Fact>

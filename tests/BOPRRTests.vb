@@ -58,6 +58,30 @@ Public Class BOPRRTests
     End Sub
 
     <Fact>
+    Public Sub ANewSB28OrMS87BookStartsAfterABookCompletedAcrossAMonthEnd()
+        Seed()
+        UI.Sql("UPDATE SystemConfig SET [Value] = '3' WHERE [Key] IN ('Max28', 'Max87')")
+        For Each used In {(1, "29-10-2026"), (2, "01-11-2026"), (3, "02-11-2026")}
+            For Each prType In {"SB28", "MS87"}
+                UI.Sql("INSERT INTO BOPR (PRType, BOName, Date, PRNo, BookNo, Remarks) VALUES (@p0, 'Rampur BO', @p1, @p2, 20, 'Used')", prType, used.Item2, used.Item1)
+            Next
+        Next
+        UI.Run(Sub()
+                   Dim f = UI.Open(Of BOPRR)()
+                   For Each t In {("2", "btn28", "TabPage5"), ("3", "btn87", "TabPage3")}
+                       UI.ShowTab(f, t.Item3)
+                       UI.C(Of ComboBox)(f, "CBOffice" & t.Item1).SelectedIndex = 0
+                       UI.Type(f, "TBdate" & t.Item1, "03-11-2026")
+                       UI.Type(f, "TBRno" & t.Item1, "1")
+                       UI.Type(f, "TBRBno" & t.Item1, "21")
+                       UI.Click(f, t.Item2)
+                   Next
+                   Assert.Null(UI.Said("is not complete"))
+               End Sub)
+        Assert.Equal(2L, UI.Sql("SELECT COUNT(*) FROM BOPR WHERE BookNo = 21").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesTheLastEntryOfEachTab()
         Seed(("SB26", "Rampur BO", 1, 7), ("SB26", "Rampur BO", 2, 7), ("SB28", "Rampur BO", 1, 4), ("SB28", "Rampur BO", 2, 4),
              ("MS87", "Rampur BO", 1, 9), ("MS87", "Rampur BO", 2, 9))
@@ -86,6 +110,8 @@ Public Class BOPRRTests
                    UI.Type(f, "TBRBno4", "3")
                    UI.Click(f, "btncancelled")
                    Assert.NotNull(UI.Said("cancelled and saved"))
+                   Assert.Null(UI.Said("Error loading"))
+                   Assert.Equal(2, UI.C(Of DataGridView)(f, "DataGridView2").Rows.Count) ' the receipt and the blank row
                End Sub)
         Assert.Equal({"SB28", "Sitapur BO", "3", "7", "Cancelled"}, UI.Sql("SELECT * FROM BOPRC").Rows(0).ItemArray.Select(Function(v) v.ToString()))
     End Sub
@@ -100,6 +126,7 @@ Public Class BOPRRTests
                    UI.C(Of ComboBox)(f, "CBOffice4").SelectedIndex = 0
                    UI.Click(f, "Button13")
                    Assert.NotNull(UI.Said("Deleted successfully"))
+                   Assert.Null(UI.Said("Error loading"))
                End Sub)
         Assert.Equal("SB26", UI.Sql("SELECT PRType FROM BOPRC").Rows.Cast(Of DataRow).Single()(0))
     End Sub

@@ -32,10 +32,28 @@ Public Class BOdataTests
                    UI.Type(f, "TextBox1", "521001")
                    UI.Click(f, "Button3")
                    Assert.NotNull(UI.Said("3 office records loaded"))
+                   Assert.Equal({"SO11", "BO21", "BO22"}, UI.C(Of DataGridView)(f, "dgvOffices").Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
                End Sub)
         Dim rows = UI.Sql("SELECT [Facility ID], [Office Type] FROM BOnamesck ORDER BY rowid")
         Assert.Equal({"SO11", "BO21", "BO22"}, rows.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
         Assert.Equal("SO999", CStr(rows.Rows(0)(1)))
+    End Sub
+
+    <Fact>
+    Public Sub ANewInstallFetchesTheSampleOfficesAndTheModulesThatNeedOfficesOpen()
+        UI.FreshDb()
+        UI.Run(Sub()
+                   Dim f = UI.Open(Of BOdata)()
+                   UI.Type(f, "TextBox1", "123456")
+                   UI.Click(f, "Button3")
+                   Assert.NotNull(UI.Said("4 office records loaded"))
+                   Dim home = UI.Open(Of Form1)()
+                   UI.Click(home, "Button6")
+                   Assert.Null(UI.Said("No configuration data found"))
+                   Assert.True(Application.OpenForms.OfType(Of BOHVW)().Single().Visible)
+               End Sub)
+        Assert.Equal({"Sample SO", "Sample One BO", "Sample Three BO", "Sample Two BO"},
+                     UI.Sql("SELECT [Name of the BO] FROM BOnamesck ORDER BY rowid").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
     End Sub
 
     <Fact>

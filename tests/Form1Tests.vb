@@ -44,6 +44,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub AModuleRefusedAtItsLoadOpensOnceTheOfficeIsConfigured()
+        UI.FreshDb()
+        UI.Run(Sub()
+                   Dim home = UI.Open(Of Form1)()
+                   UI.Click(home, "Button13")
+                   Assert.NotNull(UI.Said("configure the Office Details first"))
+                   UI.Sql("INSERT INTO SystemConfig ([Key], [Value]) VALUES ('From3', '521001')")
+                   UI.Click(home, "Button13")
+                   Assert.True(Application.OpenForms.OfType(Of Ordinary)().Any(Function(o) Not o.IsDisposed AndAlso o.Visible))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub VoucherChecksAreRefusedPast200StoredDates()
         UI.FreshDb()
         UI.Sql("INSERT INTO BOnamesck ([Facility ID], [Name of the BO], [Office Type]) VALUES ('BO1', 'Rampur BO', 'BO')")

@@ -133,6 +133,12 @@ Public Module UI
         C(Of Control)(f, name).Text = text
     End Sub
 
+    ''' <summary>Presses Enter in a control (raised through the control's own OnKeyDown).</summary>
+    Public Sub PressEnter(box As Control)
+        GetType(Control).GetMethod("OnKeyDown", Flags).Invoke(box, {New KeyEventArgs(Keys.Enter)})
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>The last message box text that contains part, or Nothing.</summary>
     Public Function Said(part As String) As String
         Return Seen.LastOrDefault(Function(s) s.IndexOf(part, StringComparison.OrdinalIgnoreCase) >= 0)

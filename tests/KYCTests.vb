@@ -53,6 +53,34 @@ Public Class KYCTests
     End Sub
 
     <Fact>
+    Public Sub GridsReloadAfterEachSaveEnterDeleteAndShow()
+        Seed()
+        Dim counts As New List(Of Integer)
+        Dim rowsOf = Function(f As Form, grid As String) UI.C(Of DataGridView)(f, grid).Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
+        UI.Run(Sub()
+                   Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage1")
+                   For Each cif In {"111111111", "222222222", "333333333"}
+                       UI.Type(f, "TBB2", cif)
+                       UI.Type(f, "TBB3", cif & "0")
+                       If cif.StartsWith("3") Then UI.PressEnter(UI.C(Of TextBox)(f, "TBB3")) Else UI.Click(f, "BtnSaveKYC")
+                   Next
+                   UI.C(Of DataGridView)(f, "DgvKYC").Rows(0).Selected = True
+                   UI.Click(f, "BtnDeleteKYC")
+                   counts.Add(rowsOf(f, "DgvKYC"))
+                   UI.ShowTab(f, "TabPage5")
+                   UI.Type(f, "TBDatefrom", Today)
+                   UI.Click(f, "Button10") : UI.Click(f, "Button10")
+                   counts.Add(rowsOf(f, "DgvKYC1"))
+                   UI.ShowTab(f, "TabPage3")
+                   UI.Click(f, "btn87") : UI.Click(f, "btn87")
+                   counts.Add(rowsOf(f, "DgvKYC2"))
+               End Sub)
+        Assert.Equal(3, UI.Seen.Where(Function(s) s.Contains("saved successfully")).Count())
+        Assert.Null(UI.Said("Error loading"))
+        Assert.Equal({2, 2, 2}, counts)
+    End Sub
+
+    <Fact>
     Public Sub SaveConfigStoresHONameAndCPCAddress()
         Seed()
         UI.Run(Sub()

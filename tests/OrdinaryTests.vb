@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class OrdinaryTests
     Private Shared Sub Configure()
         UI.FreshDb()
@@ -7,12 +5,10 @@ Public Class OrdinaryTests
         UI.Sql("INSERT INTO OfficeMaster (fid, facilitydesc, ftype, pincode) VALUES ('BO1', 'A BO', 'BO', '522002'), ('BO2', 'B BO', 'BO', '533003')")
     End Sub
 
-    ''' <summary>Types into a text box and presses Enter there (raised through the control's own OnKeyDown).</summary>
+    ''' <summary>Types into a text box and presses Enter there.</summary>
     Private Shared Sub Enter(f As Form, box As String, text As String)
-        Dim tb = UI.C(Of TextBox)(f, box)
-        tb.Text = text
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tb, {New KeyEventArgs(Keys.Enter)})
-        Application.DoEvents()
+        UI.Type(f, box, text)
+        UI.PressEnter(UI.C(Of TextBox)(f, box))
     End Sub
 
     Private Shared Function Today() As DataTable

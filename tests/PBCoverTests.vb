@@ -158,7 +158,7 @@ Public Class PBCoverTests
                    Assert.NotNull(UI.Said("1 new account record(s) successfully transferred"))
                    Assert.NotNull(UI.Said("Data copied"))
                    Dim top = UI.C(Of DataGridView)(f, "DgvSB5").Rows(0)
-                   Assert.Equal({"4001234N", "RMP", "CC01", "500", Today}, {"SNo", "BO", "RefNo", "Amount", "Date"}.Select(Function(c) CStr(top.Cells(c).Value)).ToArray())
+                   Assert.Equal({"4001234N", "RMP", "CC01", "500", Today, "SB"}, {"SNo", "BO", "RefNo", "Amount", "Date", "Remarks"}.Select(Function(c) CStr(top.Cells(c).Value)).ToArray())
                End Sub)
         Dim imported = UI.Sql("SELECT [Type], [Account No], [BO ID], [Deposit], [DI] FROM BOnewacc ORDER BY [Type] DESC").Rows
         Assert.Equal("RICT|4001234N|BO21309111001|500|20.0", String.Join("|", imported(0).ItemArray))

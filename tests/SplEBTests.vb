@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports DocumentFormat.OpenXml.Packaging
 
 ' BO interest posting (SplEB, with TempInt and frmDataEntry): one test per job of shared/JOBS.md.
@@ -34,11 +33,6 @@ Public Class SplEBTests
     Private Shared Function Texts(r As DataRow) As String()
         Return r.ItemArray.Select(Function(v) If(IsDBNull(v), "", CStr(v))).ToArray()
     End Function
-
-    Private Shared Sub PressEnter(box As Control)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(Keys.Enter)})
-        Application.DoEvents()
-    End Sub
 
     <Fact>
     Public Sub SavingTheWorkingYearStoresItWithTheCutoffAndBuildsTheYearColumns()
@@ -77,10 +71,13 @@ Public Class SplEBTests
                    UI.Answer(csv)
                    UI.Click(f, "btnImport")
                    Assert.NotNull(UI.Said("Total records added: 2"))
+                   UI.Type(f, "TBaccno", "0012345678")
+                   PressEnter(UI.C(Of TextBox)(f, "TBaccno"))
+                   Assert.NotNull(UI.Said("saved successfully"))
                End Sub)
         Dim m = UI.Sql("SELECT AccountNo, BOName, Scheme, Name, BAT, MDLT, Status, [" & FY & "] FROM MasterTable ORDER BY AccountNo").Rows
         Assert.Equal(3, m.Count)
-        Assert.Equal({"0012345678", "Kheri BO", "SBBAS", "Ram Lal", "1500", "05-12-2026", "ACTIVE", ""}, Texts(m(0)))
+        Assert.Equal({"0012345678", "Kheri BO", "SBBAS", "Ram Lal", "1500", "05-12-2026", "ACTIVE", Today}, Texts(m(0)))
         Assert.Equal({"0099999999", "Kheri BO", "SBBAS", "Depositor 0099999999", "1500", "01-12-2026", "CLOSED", "CLD/TFD"}, Texts(m(1)))
         Assert.Equal({"0123456789", "Kheri BO", "SBBAS", "Sita Devi", "320", "20-11-2026", "ACTIVE", ""}, Texts(m(2)))
     End Sub
@@ -154,6 +151,7 @@ Public Class SplEBTests
         Assert.Equal("0012345678", pending.Cell(7, 2).GetString())
         Assert.Equal("SBBAS", pending.Cell(7, 3).GetString())
         Dim received = Shown(start)
+        Assert.Equal("List of PBs received for interest posting from Kheri BO BO", received.Cell(1, 1).GetString())
         Assert.Equal({"0012345679", "05/12/2026"}, {received.Cell(3, 2).GetString(), received.Cell(3, 3).GetString()})
         Assert.Equal("", received.Cell(4, 2).GetString())
     End Sub
@@ -285,7 +283,7 @@ Public Class SplEBTests
                    UI.Sql("INSERT INTO SplErrorBook (LRStatus) VALUES (@p0)", Today)
                    UI.Click(f, "btnGenerateSplErrorBook")
                    Assert.NotNull(UI.Said("2 records added"))
-                   Assert.Equal(3, UI.C(Of DataGridView)(f, "dgvErrors").Rows.Count)
+                   Assert.Equal(2, UI.C(Of DataGridView)(f, "dgvErrors").Rows.Count)
                End Sub)
         Dim rows = UI.Sql("SELECT AccountNo, BOName, DLT, [Date of Call] FROM SplErrorBook WHERE AccountNo IS NOT NULL ORDER BY AccountNo").Rows
         Assert.Equal({"0012345678", "Kheri BO", "05-12-2026", Today}, Texts(rows(0)))
@@ -300,12 +298,13 @@ Public Class SplEBTests
         UI.Run(Sub()
                    Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage4")
                    Dim g = UI.C(Of DataGridView)(f, "dgvErrors")
-                   UI.Click(f, "btnSave")
-                   Assert.NotNull(UI.Said("Save Blocked!"))
-                   For i = 0 To g.Rows.Count - 1
-                       g.Rows(i).Cells("RL NO sent to Depositor").Value = "RL" & i
+                   Assert.Equal(2, g.Rows.Count) ' the accounts, not the letters' run-date row
+                   For i = 0 To 1
+                       UI.Click(f, "btnSave")
+                       g.Rows(i).Cells("RL NO sent to Depositor").Value = "RL" & (i + 1)
                    Next
-                   g.Rows(1).Cells("Date Receipt of PB").Value = "12/12/2026"
+                   Assert.Equal(2, UI.Seen.Where(Function(s) s.StartsWith("Save Blocked!")).Count())
+                   g.Rows(0).Cells("Date Receipt of PB").Value = "12/12/2026"
                    UI.Click(f, "btnSave")
                    Assert.NotNull(UI.Said("All changes saved"))
                End Sub)
