@@ -353,6 +353,7 @@ Public Class BOHVW
             ' ShowDialog returns only when BOdata closes, and the caller's transaction stays open
             ' meanwhile.
             officeDataForm.ShowDialog()
+            officeDataForm.Dispose()
         End If
     End Sub
 
@@ -488,6 +489,7 @@ Public Class BOHVW
 
             Dim officeDataForm As New BOdata
             officeDataForm.ShowDialog()
+            officeDataForm.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -751,6 +753,7 @@ Public Class BOHVW
                         ' 3. Open BOdata form modal
                         Dim officeDataForm As New BOdata
                         officeDataForm.ShowDialog()
+                        officeDataForm.Dispose()
 
                         LB1.Visible = False
                         Exit Sub
@@ -1131,6 +1134,7 @@ Public Class BOHVW
                 ' --- OPEN MEMO FORM MODAL ---
                 Dim memoForm As New HVWmemo()
                 memoForm.ShowDialog()
+                memoForm.Dispose()
 
             Catch ex As Exception
                 MessageBox.Show("Database error recorded during the final generation process: " & ex.Message, "Process Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1589,6 +1593,7 @@ Public Class BOHVW
         ' --- OPEN GRID SCREEN FOR MANUAL VERIFICATION UPDATE ---
         Dim screenForm As New BOHVWU()
         screenForm.ShowDialog()
+        screenForm.Dispose()
     End Sub
 
     Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles Button3.Click
@@ -1603,6 +1608,7 @@ Public Class BOHVW
         ' --- OPEN GRID SCREEN SHOWING HVW MASTER DATA ---
         Dim screenForm As New BOHVWM()
         screenForm.ShowDialog()
+        screenForm.Dispose()
     End Sub
 
     ''' <summary>

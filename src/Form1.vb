@@ -343,6 +343,7 @@ Public Class Form1
         Dim clear As New ClearData
         ' Modal, so the home screen is blocked until ClearData closes.
         clear.ShowDialog()
+        clear.Dispose()
     End Sub
     ''' <summary>
     ''' Failures are shown but not rethrown, so closing still continues with the backup.

@@ -515,6 +515,7 @@ Public Class Form2
                         MessageBox.Show($"Office name not available for {newCodesCount} offices. Please enter names.", "Missing Names", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Dim visit1 As New BOdata()
                         visit1.ShowDialog()
+                        visit1.Dispose()
                         Return
                     End If
 
@@ -1342,6 +1343,7 @@ Public Class Form2
                             MessageBox.Show($"Office name not available for {newCodesCount} offices. Please enter names.", "Missing Names", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Dim f As New BOdata
                             f.ShowDialog()
+                            f.Dispose()
                             Exit Sub
                         End If
 

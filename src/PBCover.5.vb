@@ -46,6 +46,7 @@ Partial Public Class PBCover
                 ' Automatically open BOFSI form
                 Dim boFsiForm As New BOFSI()
                 boFsiForm.ShowDialog()
+                boFsiForm.Dispose()
                 Return
             End If
 
@@ -355,6 +356,7 @@ Partial Public Class PBCover
                             MessageBox.Show($"Office name not available for {recordCount} offices. Please enter names.", "Missing Names", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Dim boDataForm As New BOdata()
                             boDataForm.ShowDialog()
+                            boDataForm.Dispose()
                             Exit Sub
                         End If
                     End Using

@@ -1116,6 +1116,7 @@ Public Class SOV
                                 MessageBox.Show(count & " transactions fetched from DB.", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Dim voucher As New SOVouchers()
                                 voucher.ShowDialog()
+                                voucher.Dispose()
                             Else
                                 MessageBox.Show("No transactions found in Master table for the date: " & processedDate, "Info", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             End If

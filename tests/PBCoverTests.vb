@@ -183,6 +183,7 @@ Public Class PBCoverTests
                                          End Sub, Action(Of Form)))
                    UI.Click(f, "Button7")
                    Assert.IsType(Of BOFSI)(asked)
+                   Assert.True(asked.IsDisposed) ' a modal form left undisposed is finalized later, and Mono's finalizer then lays out its closed owner and ends the program
                    Assert.NotNull(UI.Said("No BO new account office code found"))
                End Sub)
         UI.Sql("INSERT INTO BOFSI1 ([S.NO], BOname1, BOname, BOcode) VALUES ('1', 'Sitapur BO', 'STP', '4001234N')")
