@@ -544,6 +544,7 @@ Partial Public Class SplEB
 
                 ProcessMasterSync(schemeName)
                 LoadActiveAccounts()
+                SetupReportInterface()
 
                 ProgressBar1.Value = 0
                 ProgressBar1.Visible = False

@@ -6,15 +6,17 @@ Public Class SplEBTests
     Private Shared ReadOnly Today As String = DateTime.Today.ToString("dd/MM/yyyy")
 
     ' The first job, as every later one needs it: working year 2025-2026 and the cutoff account.
-    Private Shared Sub SaveYear(Optional cutoff As String = "2000000000")
+    ' With keepOpen the window stays open, as when a user goes on to the import in it.
+    Private Shared Function SaveYear(Optional cutoff As String = "2000000000", Optional keepOpen As Boolean = False) As SplEB
         Dim f = UI.Open(Of SplEB)()
         UI.Click(f, "Button7")
         UI.Click(f, "Button4")
         UI.C(Of ComboBox)(f, "CBFY").SelectedIndex = 0
         UI.Type(f, "TextBox1", cutoff)
         UI.Click(f, "btnSaveFY")
-        f.Close()
-    End Sub
+        If Not keepOpen Then f.Close()
+        Return f
+    End Function
 
     Private Shared Sub Account(acc As String, bo As String, Optional received As String = Nothing)
         UI.Sql("INSERT INTO MasterTable (AccountNo, BOName, Scheme, Name, Address, BAT, MDLT, [" & FY & "]) VALUES (@p0, @p1, 'SBBAS', 'Depositor ' || @p0, 'Near School, Kheri, 262701', '1500', '01-12-2026', @p2)",
@@ -63,18 +65,25 @@ Public Class SplEBTests
             row("12345678", "Ram Lal", "1500.75", "05-12-2026", "Rampur SO - Kheri BO"),
             row("123456789", "Sita Devi", "320.00", "20-11-2026", "Rampur SO (Kheri BO)"),
             row("2000000001", "Too New", "10.00", "01-12-2026", "Rampur SO - Kheri BO")}))
-        UI.Run(Sub() SaveYear("2000000000"))
-        Account("0099999999", "Kheri BO")
+        Dim start = DateTime.Now.AddSeconds(-1)
+        Dim pending As ClosedXML.Excel.IXLWorksheet = Nothing
         UI.Run(Sub()
-                   Dim f = UI.Open(Of SplEB)()
-                   UI.Click(f, "Button7")
+                   Dim f = SaveYear("2000000000", keepOpen:=True)
+                   Account("0099999999", "Kheri BO")
                    UI.Answer(csv)
                    UI.Click(f, "btnImport")
                    Assert.NotNull(UI.Said("Total records added: 2"))
                    UI.Type(f, "TBaccno", "0012345678")
                    PressEnter(UI.C(Of TextBox)(f, "TBaccno"))
                    Assert.NotNull(UI.Said("saved successfully"))
+                   ' The Reports tab of the same window offers the working year and the imported office.
+                   UI.ShowTab(f, "TabPage2")
+                   Assert.Equal("2025-2026", UI.C(Of ComboBox)(f, "cbReportFY").Text)
+                   Assert.Equal({"ALL", "Kheri BO"}, UI.C(Of ComboBox)(f, "cbReportBO").Items.Cast(Of String)())
+                   UI.Click(f, "btnExportPending")
+                   pending = Shown(start)
                End Sub)
+        Assert.Equal({"0123456789", ""}, {pending.Cell(3, 2).GetString(), pending.Cell(4, 2).GetString()})
         Dim m = UI.Sql("SELECT AccountNo, BOName, Scheme, Name, BAT, MDLT, Status, [" & FY & "] FROM MasterTable ORDER BY AccountNo").Rows
         Assert.Equal(3, m.Count)
         Assert.Equal({"0012345678", "Kheri BO", "SBBAS", "Ram Lal", "1500", "05-12-2026", "ACTIVE", Today}, Texts(m(0)))
