@@ -472,6 +472,7 @@ Partial Class SplEB
         '
         'dgvEntries
         '
+        Me.dgvEntries.AllowUserToAddRows = False
         Me.dgvEntries.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvEntries.Location = New System.Drawing.Point(876, 81)
         Me.dgvEntries.Name = "dgvEntries"

@@ -96,21 +96,27 @@ Public Class SplEBTests
         UI.FreshDb()
         UI.Run(Sub() SaveYear())
         Account("0012345678", "Kheri BO")
+        Account("0012345679", "Kheri BO", "05/12/2026")
+        ' The list of passbooks received shows each receipt as soon as it is typed, and the year's receipts by date.
+        Dim listed = Function(f As SplEB) UI.C(Of DataGridView)(f, "dgvEntries").Rows.Cast(Of DataGridViewRow)() _
+                         .Select(Function(r) Convert.ToString(r.Cells(1).Value)).ToArray()
         UI.Run(Sub()
                    Dim f = UI.Open(Of SplEB)()
                    UI.Type(f, "TBdate", "10/12/2026")
                    UI.Type(f, "TBaccno", "0012345678")
                    PressEnter(UI.C(Of TextBox)(f, "TBaccno"))
                    Assert.NotNull(UI.Said("saved successfully"))
-                   Assert.Equal(1, UI.C(Of DataGridView)(f, "dgvEntries").Rows.Count)
+                   Assert.Equal({"0012345679", "0012345678"}, listed(f))
                    UI.Type(f, "TBaccno", "0012345678")
                    PressEnter(UI.C(Of TextBox)(f, "TBaccno"))
                    Assert.NotNull(UI.Said("Already Received on: 10/12/2026"))
                    UI.Type(f, "TBaccno", "0000000001")
                    PressEnter(UI.C(Of TextBox)(f, "TBaccno"))
                    Assert.NotNull(UI.Said("Invalid Account!"))
+                   f.Close()
+                   Assert.Equal({"0012345679", "0012345678"}, listed(UI.Open(Of SplEB)()))
                End Sub)
-        Assert.Equal("10/12/2026", UI.Sql("SELECT [" & FY & "] FROM MasterTable").Rows(0)(0))
+        Assert.Equal("10/12/2026", UI.Sql("SELECT [" & FY & "] FROM MasterTable WHERE AccountNo = '0012345678'").Rows(0)(0))
     End Sub
 
     <Fact>
