@@ -277,8 +277,8 @@ Public Class BOHVW
         Using cmd As New SQLiteCommand(query, dbConn)
             Dim result As Object = cmd.ExecuteScalar()
             If result IsNot Nothing AndAlso Not IsDBNull(result) Then
-                ' The value is returned as trimmed text. The header checks look for it as a plain
-                ' substring, so it must be written the way the HFTR file prints it.
+                ' The value is returned as trimmed text. The header checks look for it as text,
+                ' so it must be written the way the HFTR file prints it.
                 Return result.ToString().Trim()
             End If
         End Using
@@ -544,7 +544,7 @@ Public Class BOHVW
                     While sr.Peek() >= 0 AndAlso lineCount < 40
                         line = sr.ReadLine()
                         lineCount += 1
-                        If line.Contains("Tran Amt Low") AndAlso line.Contains(hvwAmount) Then hasAmt = True
+                        If line.Contains("Tran Amt Low") AndAlso Regex.IsMatch(line, "(?<![\d.,])" & Regex.Escape(hvwAmount) & "(?![\d,]|\.0*[1-9])") Then hasAmt = True
                         If line.Contains("Part Tran Type") AndAlso line.Contains("D") Then hasType = True
                         If line.Contains("GL SbHead Code") AndAlso line.Contains("30001") Then hasGL = True
                         If line.Contains("Delivery Channel") AndAlso line.Contains("SDP") Then hasChan = True
@@ -1261,11 +1261,10 @@ ORDER BY CAST([SlNo] AS INTEGER)"
                                 If progressCounter Mod 100 = 0 Then Application.DoEvents()
                                 Dim row As String() = parser.ReadFields()
                                 If row Is Nothing OrElse row.Length < 3 Then Continue While
-                                ' Short rows are padded so that index 22 exists. Padded slots hold
-                                ' Nothing, and the Trim calls below throw on them. That ends the
-                                ' whole import and rolls back every row, so a kept row must really
-                                ' contain columns 3 to 22.
+                                ' Short rows are padded so that index 22 exists. Padded slots are
+                                ' set to empty text, so the Trim calls below read them as blank.
                                 If row.Length < 23 Then ReDim Preserve row(22)
+                                row = Array.ConvertAll(row, Function(f) If(f, ""))
                                 ' When column 1 is blank but columns 0 and 2 are filled, every
                                 ' field from column 2 onward moves left by one.
                                 ' ["5","","0123456789","Name",...] becomes
@@ -1374,9 +1373,9 @@ ORDER BY CAST([SlNo] AS INTEGER)"
                                     End If
                                 End If
                                 Dim boIdCleaned As String = row(22).Trim()
-                                ' The BO name is title-cased and then every "So" is upper-cased.
-                                ' "Rampur So" becomes "Rampur SO".
-                                boIdCleaned = ti.TextInfo.ToTitleCase(boIdCleaned.ToLower()).Replace("So", "SO")
+                                ' The BO name is title-cased and then every whole-word "So" is
+                                ' upper-cased. "Rampur So" becomes "Rampur SO".
+                                boIdCleaned = Regex.Replace(ti.TextInfo.ToTitleCase(boIdCleaned.ToLower()), "\bSo\b", "SO")
                                 cmd.Parameters("@SNO").Value = slNo
                                 cmd.Parameters("@ACC").Value = accNo
                                 cmd.Parameters("@NAME").Value = pNameCleaned
