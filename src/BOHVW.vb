@@ -586,8 +586,8 @@ Public Class BOHVW
                         linesScanned += 1
 
                         ' The amount is the SystemConfig HVWAmount value, or "10000" when that key
-                        ' is missing, matched as plain text anywhere on the line.
-                        If fileLine.Contains("Tran Amt Low") AndAlso fileLine.Contains(amountString) Then foundAmt = True
+                        ' is missing, matched as a whole number anywhere on the line.
+                        If fileLine.Contains("Tran Amt Low") AndAlso Regex.IsMatch(fileLine, "(?<![\d.,])" & Regex.Escape(amountString) & "(?![\d,]|\.\d*[1-9])") Then foundAmt = True
                         If fileLine.Contains("Part Tran Type") AndAlso fileLine.Contains("D") Then foundPartTran = True
                         If fileLine.Contains("GL SbHead Code") AndAlso fileLine.Contains("30001") Then foundGLCode = True
                         If fileLine.Contains("Delivery Channel") AndAlso fileLine.Contains("SDP") Then foundDeliveryChan = True
