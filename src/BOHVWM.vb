@@ -145,6 +145,7 @@ Public Class BOHVWM
         Dim dbPath As String = Path.Combine(Application.StartupPath, "SOLLAZA.db")
         Dim connectionString As String = $"Data Source={dbPath};Version=3;"
         Dim dtHVW As New DataTable()
+        Dim excelApp As Microsoft.Office.Interop.Excel.Application = Nothing
         Label3.Visible = True
         Try
             '  1. Fetch data from SQLite
@@ -175,7 +176,7 @@ Public Class BOHVWM
             Dim fileName As String = "HVW_Data_" & Date.Now.ToString("ddMMyyyy_HHmmss") & ".xlsx"
             Dim filePath As String = Path.Combine(folderPath, fileName)
 
-            Dim excelApp As New Microsoft.Office.Interop.Excel.Application
+            excelApp = New Microsoft.Office.Interop.Excel.Application
             Dim workbook As Microsoft.Office.Interop.Excel.Workbook = excelApp.Workbooks.Add()
             Dim worksheet As Microsoft.Office.Interop.Excel.Worksheet = workbook.Sheets(1)
 
@@ -238,6 +239,17 @@ Public Class BOHVWM
         Catch ex As Exception
             ' The wait label is hidden on failure so it does not remain over the grid.
             Label3.Visible = False
+            ' A hidden Excel instance left from a failed export is closed without saving.
+            If excelApp IsNot Nothing Then
+                Try
+                    If Not excelApp.Visible Then
+                        excelApp.DisplayAlerts = False
+                        excelApp.Quit()
+                        System.Runtime.InteropServices.Marshal.ReleaseComObject(excelApp)
+                    End If
+                Catch
+                End Try
+            End If
             MessageBox.Show("Export failed: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
