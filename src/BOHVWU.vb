@@ -156,10 +156,14 @@ Public Class BOHVWU
             Return
         End If
 
-        ' TB1 and TB2 must hold whole numbers; other text makes Convert.ToInt32 throw.
-        Dim startMemo As Integer = Convert.ToInt32(TB1.Text)
+        ' TB1 and TB2 must hold whole numbers; other text is refused with a message.
+        Dim startMemo As Integer
+        Dim endMemo As Integer
         ' Blank To memo gives start = end, so BETWEEN matches that one number.
-        Dim endMemo As Integer = If(String.IsNullOrEmpty(TB2.Text), startMemo, Convert.ToInt32(TB2.Text))
+        If Not Integer.TryParse(TB1.Text, startMemo) OrElse Not Integer.TryParse(If(String.IsNullOrEmpty(TB2.Text), TB1.Text, TB2.Text), endMemo) Then
+            MessageBox.Show("Memo numbers must be whole numbers.", "Invalid Memo No", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
 
         ' To memo cannot be less than From Memo
         If endMemo < startMemo Then
@@ -176,7 +180,7 @@ Public Class BOHVWU
             If result = DialogResult.No Then Exit Sub
         End If
 
-        UpdateDatabase(startMemo, endMemo, TBdate.Text, CBstatus.SelectedItem.ToString(), TBB1.Text)
+        UpdateDatabase(startMemo, endMemo, TBdate.Text, CBstatus.SelectedItem.ToString(), TBB1.Text.Trim())
     End Sub
 
     ''' <summary>
@@ -418,13 +422,17 @@ Public Class BOHVWU
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         ' TB4 is optional; a blank value means a single memo. TB3 and TB4 must hold whole numbers
-        ' or Convert.ToInt32 throws.
+        ' or a message is shown.
         If String.IsNullOrEmpty(TB3.Text) Or String.IsNullOrEmpty(TBdate1.Text) Then
             MessageBox.Show("Please enter From Memo (TB3) and Reminder Date (TBdate1).", "Input Required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
-        Dim startMemo As Integer = Convert.ToInt32(TB3.Text)
-        Dim endMemo As Integer = If(String.IsNullOrEmpty(TB4.Text), startMemo, Convert.ToInt32(TB4.Text))
+        Dim startMemo As Integer
+        Dim endMemo As Integer
+        If Not Integer.TryParse(TB3.Text, startMemo) OrElse Not Integer.TryParse(If(String.IsNullOrEmpty(TB4.Text), TB3.Text, TB4.Text), endMemo) Then
+            MessageBox.Show("Memo numbers must be whole numbers.", "Invalid Memo No", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
         UpdateReminder1(startMemo, endMemo, TBdate1.Text)
 
 
@@ -468,8 +476,12 @@ Public Class BOHVWU
             MessageBox.Show("Please enter From Memo (TB5) and Reminder2 Date (TBdate2).", "Input Required", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
-        Dim startMemo As Integer = Convert.ToInt32(TB3.Text)
-        Dim endMemo As Integer = If(String.IsNullOrEmpty(TB4.Text), startMemo, Convert.ToInt32(TB4.Text))
+        Dim startMemo As Integer
+        Dim endMemo As Integer
+        If Not Integer.TryParse(TB3.Text, startMemo) OrElse Not Integer.TryParse(If(String.IsNullOrEmpty(TB4.Text), TB3.Text, TB4.Text), endMemo) Then
+            MessageBox.Show("Memo numbers must be whole numbers.", "Invalid Memo No", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
         UpdateReminder2(startMemo, endMemo, TBdate1.Text)
     End Sub
 
@@ -552,6 +564,7 @@ Public Class BOHVWU
     ''' changes which columns open up.
     ''' </summary>
     Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles Button3.Click
+        dgvBOHVWU.ReadOnly = False
         For col As Integer = 0 To dgvBOHVWU.Columns.Count - 1
             dgvBOHVWU.Columns(col).ReadOnly = True
         Next
@@ -567,7 +580,6 @@ Public Class BOHVWU
         dgvBOHVWU.MultiSelect = False
         ' EditOnEnter starts editing as soon as a cell is entered, with no double-click.
         dgvBOHVWU.EditMode = DataGridViewEditMode.EditOnEnter
-        dgvBOHVWU.ReadOnly = False
 
         MsgBox("Data Unlocked. Change the data from Date of Memo to Remider and click change after modifications")
     End Sub
