@@ -179,6 +179,7 @@ Partial Public Class BOPRR
             ' Refresh Excel to show changes
             xlApp.ScreenUpdating = True
         Catch ex As Exception
+            xlApp.ScreenUpdating = True
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -193,7 +194,7 @@ Partial Public Class BOPRR
             ' BO Header
             With xlWS.Range(xlWS.Cells(currentRow, 1), xlWS.Cells(currentRow, 6))
                 .Merge()
-                .Value = boCode & " Index Register of " & CBOffice4.Text
+                .Value = boCode & " Index Register of " & CBOffice11.Text
                 .Font.Bold = True
             End With
             currentRow += 1
@@ -218,10 +219,10 @@ Partial Public Class BOPRR
                 ' than restarting at 1.
                 xlWS.Cells(currentRow, 1).Value = (row + 1)
                 xlWS.Cells(currentRow, 2).Value = dt.Rows(row)("BOName").ToString
-                xlWS.Cells(currentRow, 3).Value = dt.Rows(row)("CreatedDate").ToString()
-                xlWS.Cells(currentRow, 4).Value = dt.Rows(row)("ReceiptNo").ToString()
-                xlWS.Cells(currentRow, 5).Value = dt.Rows(row)("RefNo").ToString()
-                xlWS.Cells(currentRow, 6).Value = dt.Rows(row)("Status").ToString()
+                xlWS.Cells(currentRow, 3).Value = dt.Rows(row)("Date").ToString()
+                xlWS.Cells(currentRow, 4).Value = dt.Rows(row)("PRNo").ToString()
+                xlWS.Cells(currentRow, 5).Value = dt.Rows(row)("BookNo").ToString()
+                xlWS.Cells(currentRow, 6).Value = dt.Rows(row)("Remarks").ToString()
 
                 currentRow += 1
                 row += 1
@@ -234,9 +235,6 @@ Partial Public Class BOPRR
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
-        lblstatusreport.Visible = True
-        lblstatusreport.Text = "Please wait Generating Report"
-
         If CBOffice11.Text.Trim() = "" Then
             MsgBox("Please select office")
             Exit Sub
@@ -266,6 +264,9 @@ Partial Public Class BOPRR
             MsgBox("From Date cannot be greater than To Date")
             Exit Sub
         End If
+
+        lblstatusreport.Visible = True
+        lblstatusreport.Text = "Please wait Generating Report"
 
         GenerateBOPRReport_Fast(fromDate, toDate)
 
