@@ -135,9 +135,12 @@ Partial Public Class BOPRR
             xlApp.Visible = True
         Catch ex As Exception
             MsgBox("Error: " & ex.Message)
+            xlWB.Close(False)
+            xlApp.Quit()
+            xlApp = Nothing
         Finally
-            ' Screen updating is restored on the error path as well.
-            xlApp.ScreenUpdating = True
+            ' Screen updating is restored whenever Excel is still running.
+            If xlApp IsNot Nothing Then xlApp.ScreenUpdating = True
         End Try
     End Sub
 
