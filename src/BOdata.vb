@@ -3,7 +3,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Settings form for office rows in BOnamesck and key/value pairs in SystemConfig, all in SOLLAZA.db.
-''' Closing the form always runs SaveData first, so every close path, including the one after
+''' Closing the form runs SaveData once its checks pass, so every close path, including the one after
 ''' Button2 saves, writes the grid and text boxes again.
 ''' </summary>
 Public Class BOdata
@@ -245,8 +245,8 @@ Public Class BOdata
             Return
         End If
 
-        ' Despite its name, this holds a relative connection string, not a file path.
-        Dim dbPath As String = "Data Source=SOLLAZA.db;Version=3;"
+        ' Despite its name, this holds a connection string, not a file path.
+        Dim dbPath As String = "Data Source=" & Path.Combine(Application.StartupPath, "SOLLAZA.db") & ";Version=3;"
         Using conn As New SQLiteConnection(dbPath)
             Try
                 conn.Open()
@@ -479,17 +479,6 @@ Public Class BOdata
 
         ' DataGridView ko save karne se pehle hi aakhiri bar lene ki koshish aur validation chalaye
         Try
-            ' Saving happens before the checks below. A failed check cancels the close, but it
-            ' does not undo what SaveData has already committed.
-            SaveData()
-        Catch ex As Exception
-            MessageBox.Show("Error saving data during close: " & ex.Message)
-            ' Keeps the form open so the unsaved grid and text box values are still there.
-            e.Cancel = True ' Save fail hui to closing rok do taaki data loss na ho
-            Exit Sub
-        End Try
-
-        Try
             ' 1. DataGridView required fields ki validation
             For Each row As DataGridViewRow In dgvOffices.Rows
                 If Not row.IsNewRow Then
@@ -522,6 +511,18 @@ Public Class BOdata
         Catch ex As Exception
             MessageBox.Show("Error during closing data validation: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
+        End Try
+
+        If e.Cancel Then Exit Sub
+
+        Try
+            ' Saving happens only after the checks above pass.
+            SaveData()
+        Catch ex As Exception
+            MessageBox.Show("Error saving data during close: " & ex.Message)
+            ' Keeps the form open so the unsaved grid and text box values are still there.
+            e.Cancel = True ' Save fail hui to closing rok do taaki data loss na ho
+            Exit Sub
         End Try
 
     End Sub
