@@ -158,13 +158,14 @@ Public Class Barcode
                     e.Graphics.DrawImage(bitmap, 10, yPos, 180, 20)
                 End Using
 
-                Dim textFont As New Font("Arial", 12, FontStyle.Regular)
+                Using textFont As New Font("Arial", 12, FontStyle.Regular)
                 ' Calculate center position
                 Dim textWidth As Single = e.Graphics.MeasureString(barcodeText, textFont).Width
                 ' For example, text 100 wide gives 10 + (180 - 100) / 2 = 50, centred under the
                 ' bars.
                 Dim centerX As Single = 10 + (180 - textWidth) / 2  ' 10 = left margin, 180 = image width
                 e.Graphics.DrawString(barcodeText, textFont, Brushes.Black, centerX, yPos + 22)
+                End Using
                 ' Each label takes 55 units: 20 for the bars, a 2 gap, then the text. With five
                 ' codes the last bars start at y = 235.
                 yPos += 55
