@@ -147,7 +147,7 @@ Public Class Barcode
                     e.Graphics.DrawImage(bmp, 10, yPos, 180, 20)
                 End Using
 
-                Dim font As New Drawing.Font("Arial", 12, FontStyle.Regular)
+                Using font As New Drawing.Font("Arial", 12, FontStyle.Regular)
                 Dim textSize = e.Graphics.MeasureString(barcode, font)
                 Dim leftMargin As Integer = 10
                 Dim availableWidth As Integer = 180
@@ -156,6 +156,7 @@ Public Class Barcode
                 Dim xPos As Single = leftMargin + (availableWidth - textSize.Width) / 2
                 ' Places the text 2 units below the 20-high barcode.
                 e.Graphics.DrawString(barcode, font, Brushes.Black, xPos, yPos + 22)
+                End Using
 
                 yPos += 55
             Next
