@@ -31,7 +31,7 @@ Public Class Form1
 
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
 
@@ -98,7 +98,7 @@ Public Class Form1
 
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
 
@@ -365,7 +365,7 @@ Public Class Form1
 
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
 
