@@ -23,7 +23,7 @@ Public Class Form1
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
 
@@ -89,7 +89,7 @@ Public Class Form1
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
 
@@ -322,7 +322,7 @@ Public Class Form1
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
 
@@ -546,7 +546,7 @@ Public Class Form1
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
 
@@ -621,7 +621,7 @@ Public Class Form1
                 End Using
             Catch ex As Exception
                 MessageBox.Show("Error checking configuration: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Me.Close()
+                Return
             End Try
         End Using
         Dim existingsilent As Silent = Application.OpenForms.OfType(Of Silent).FirstOrDefault
