@@ -886,9 +886,8 @@ Public Class Form2
 
         Try
 
-            ' This path resolves against the current working directory, not
-            ' Application.StartupPath.
-            Dim constr As String = "Data Source=SOLLAZA.db;Version=3;"
+            ' This path resolves against Application.StartupPath.
+            Dim constr As String = "Data Source=" & IO.Path.Combine(Application.StartupPath, "SOLLAZA.db") & ";Version=3;"
 
             Using con As New SQLiteConnection(constr)
                 con.Open()
@@ -1112,7 +1111,7 @@ Public Class Form2
             ' Key = Tran ID for RICT rows, a row key otherwise. Value = list of row indexes.
             Dim rowsByTranId As New Dictionary(Of String, List(Of Integer))
             For i As Integer = 1 To lastRow
-                Dim snoCheck As String = If(data(i, 3)?.ToString(), "")
+                Dim snoCheck As String = If(data(i, 3)?.ToString().Trim(), "")
                 Dim snoNum As Integer
                 If Integer.TryParse(snoCheck, snoNum) Then
                     Dim forType As String = If(data(i, 5)?.ToString().Trim(), "")
