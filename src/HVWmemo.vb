@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Data.SQLite
+Imports System.Collections.Generic
 Public Class HVWmemo
 
     Private Sub HVWmemo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -183,6 +184,7 @@ Public Class HVWmemo
         Dim updateQuery As String = "UPDATE BOHVW SET [Memo No] = @MemoNo WHERE [SlNo] = @SlNo;"
 
         Dim dt As Object = Dgvfull.DataSource
+        Dim pendingMemoRows As New List(Of KeyValuePair(Of DataRow, String))()
         Using conn As New SQLiteConnection(connString)
             Try
                 conn.Open()
@@ -208,10 +210,12 @@ Public Class HVWmemo
                                 If Not String.IsNullOrEmpty(slNo) Then
                                     ' --- UPDATED: Update both the DataTable (for UI autoincrement) and the Database ---
                                     If drv IsNot Nothing Then
-                                        ' Writing through the DataRow lets the bound grid show the
-                                        ' new number. The number is stored as text, like the value
-                                        ' sent to the database.
-                                        drv.Row("Memo No") = currentMemo.ToString()
+                                        ' The DataRow is written after the loop, so a sort on Memo
+                                        ' No cannot move rows while they are numbered. Writing
+                                        ' through it lets the bound grid show the new number. The
+                                        ' number is stored as text, like the value sent to the
+                                        ' database.
+                                        pendingMemoRows.Add(New KeyValuePair(Of DataRow, String)(drv.Row, currentMemo.ToString()))
                                     Else
                                         row.Cells("Memo No").Value = currentMemo.ToString()
                                     End If
@@ -230,6 +234,10 @@ Public Class HVWmemo
                     ' disposed uncommitted, and all database updates are rolled back together.
                     transaction.Commit()
                 End Using
+
+                For Each pending As KeyValuePair(Of DataRow, String) In pendingMemoRows
+                    pending.Key("Memo No") = pending.Value
+                Next
 
                 ' Refresh the DataGridView so it displays the changes immediately
                 Dgvfull.Refresh()
@@ -698,7 +706,7 @@ Public Class HVWmemo
             End If
 
             ' Write output and launch file
-            File.WriteAllText(newPath, content, System.Text.Encoding.ASCII)
+            File.WriteAllText(newPath, RtfUnicodeEscape(content), System.Text.Encoding.ASCII)
             Process.Start(New ProcessStartInfo(newPath) With {.UseShellExecute = True})
 
             Label3.Visible = False
@@ -769,8 +777,8 @@ Public Class HVWmemo
                 sb.AppendLine("</style></head><body>")
 
                 sb.AppendLine("<div class='title'>DEPARTMENT OF POSTS, INDIA</div><br>")
-                sb.AppendLine("<div><b>From:</b><br>" & f1 & "<br>" & f2 & "<br>" & f3 & "</div><br>")
-                sb.AppendLine("<div><b>To:</b><br>" & t1 & "<br>" & t2 & "<br>" & t3 & "</div><br>")
+                sb.AppendLine("<div><b>From:</b><br>" & System.Net.WebUtility.HtmlEncode(f1) & "<br>" & System.Net.WebUtility.HtmlEncode(f2) & "<br>" & System.Net.WebUtility.HtmlEncode(f3) & "</div><br>")
+                sb.AppendLine("<div><b>To:</b><br>" & System.Net.WebUtility.HtmlEncode(t1) & "<br>" & System.Net.WebUtility.HtmlEncode(t2) & "<br>" & System.Net.WebUtility.HtmlEncode(t3) & "</div><br>")
                 ' The letter number is built only from today's date, so every letter generated on
                 ' the same day carries the same number.
                 sb.AppendLine("<div><b>Letter No:</b> SO/MISC/HVW/" & DateTime.Now.ToString("ddMMyyyy") & " &nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp; <b>Dated:</b> " & DateTime.Today.ToString("dd/MM/yyyy") & "</div><br>")
@@ -790,17 +798,17 @@ Public Class HVWmemo
                     Using r As SQLiteDataReader = m.ExecuteReader()
                         Dim c As Integer = 1
                         While r.Read()
-                            ' Values are placed into the HTML exactly as stored, so the amount
-                            ' keeps its stored decimals. Characters such as < or & in a value are
-                            ' read as markup.
-                            sb.AppendLine("<tr><td class='center'>" & c & "</td><td>" & r("Memo No").ToString() & "</td><td>" & r("Account Number").ToString() & "</td><td>" & r("Date of Transaction").ToString() & "</td><td style='text-align:right;'>" & r("Amount of Transaction").ToString() & "</td><td>" & r("Name of the BO").ToString() & "</td></tr>")
+                            ' Values are placed into the HTML as stored, so the amount keeps its
+                            ' stored decimals. Characters such as < or & in a value are encoded
+                            ' and shown as text.
+                            sb.AppendLine("<tr><td class='center'>" & c & "</td><td>" & System.Net.WebUtility.HtmlEncode(r("Memo No").ToString()) & "</td><td>" & System.Net.WebUtility.HtmlEncode(r("Account Number").ToString()) & "</td><td>" & System.Net.WebUtility.HtmlEncode(r("Date of Transaction").ToString()) & "</td><td style='text-align:right;'>" & System.Net.WebUtility.HtmlEncode(r("Amount of Transaction").ToString()) & "</td><td>" & System.Net.WebUtility.HtmlEncode(r("Name of the BO").ToString()) & "</td></tr>")
                             c += 1
                         End While
                     End Using
                 End Using
 
                 ' Footer signatures
-                sb.AppendLine("</table><br><br><div style='text-align:right;'>" & f1 & ", " & f2 & "</div></body></html>")
+                sb.AppendLine("</table><br><br><div style='text-align:right;'>" & System.Net.WebUtility.HtmlEncode(f1) & ", " & System.Net.WebUtility.HtmlEncode(f2) & "</div></body></html>")
             End Using
 
             ' Write output and launch file
@@ -811,6 +819,20 @@ Public Class HVWmemo
             MessageBox.Show("Error : " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
+
+    Private Shared Function RtfUnicodeEscape(text As String) As String
+        Dim sb As New System.Text.StringBuilder(text.Length)
+        For Each ch As Char In text
+            Dim code As Integer = Convert.ToInt32(ch)
+            If code > 127 Then
+                If code > 32767 Then code -= 65536
+                sb.Append("\u" & code.ToString() & "?")
+            Else
+                sb.Append(ch)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 
     Private Sub CenterPanel()
         ' Make the panel fill the form completely
