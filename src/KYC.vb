@@ -1,6 +1,7 @@
 Imports System.Data.SQLite
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports System.IO
+Imports System.Linq
 
 Public Class kyc
     ' Database Connection Variables
@@ -204,7 +205,7 @@ Public Class kyc
 
         ' --- CIF ID Validation ---
         Dim cifId As String = TBB2.Text.Trim()
-        If cifId.Length <> 9 OrElse Not IsNumeric(cifId) Then
+        If cifId.Length <> 9 OrElse cifId.Any(Function(c) c < "0"c OrElse c > "9"c) Then
             MessageBox.Show("CIF ID must be exactly 9 digits and contain numbers only.", "Validation Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             TBB2.Focus()
             Exit Sub
@@ -357,10 +358,11 @@ Public Class kyc
     ' --- Universal Form-Level Return Key Handler ---
     ' It intercepts Enter and shifts focus to the next logical form field.
     Private Sub KYC_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
-        ' KeyPreview is set in kyc_Load, so this runs for Enter from any control and moves focus
+        ' KeyPreview is set in kyc_Load, so this runs for Enter from any control except TBB3,
+        ' whose own handler saves on Enter, and moves focus
         ' in TabIndex order. The arguments are forward, tab stops only, nested controls included,
         ' and wrap around. Moving focus raises Validating, which can keep focus on TBB2.
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter AndAlso Not TBB3.Focused Then
             e.SuppressKeyPress = True
             e.Handled = True
 
@@ -851,7 +853,18 @@ Public Class kyc
         If saveDialog.ShowDialog() = DialogResult.OK Then
             ' The workbook is closed and Excel quit before the COM references are released.
             ' Releasing them first would leave the workbook open with nothing able to close it.
-            workbook.SaveAs(saveDialog.FileName)
+            Try
+                workbook.SaveAs(saveDialog.FileName)
+            Catch ex As Exception
+                workbook.Close(False)
+                excelApp.Quit()
+                ReleaseObject(worksheet)
+                ReleaseObject(workbook)
+                ReleaseObject(excelApp)
+                lblstatusreport.Visible = False
+                MessageBox.Show("Error saving Excel file: " & ex.Message, "Excel Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
             workbook.Close()
             excelApp.Quit()
 
@@ -1432,6 +1445,9 @@ Public Class kyc
         Dim SoName As String = ""
         Dim hoName As String = TBHO.Text.Trim()
         Dim cpcAddress As String = TBCPC.Text.Trim()
+        Dim excelApp As Excel.Application = Nothing
+        Dim workbook As Excel.Workbook = Nothing
+        Dim worksheet As Excel.Worksheet = Nothing
 
         Try
             ' Check HO Name
@@ -1515,9 +1531,9 @@ Public Class kyc
                 lblstatusreport.Refresh()
 
                 ' --- EXCEL CREATION ---
-                Dim excelApp As New Excel.Application
-                Dim workbook As Excel.Workbook = excelApp.Workbooks.Add()
-                Dim worksheet As Excel.Worksheet = CType(workbook.Sheets(1), Excel.Worksheet)
+                excelApp = New Excel.Application
+                workbook = excelApp.Workbooks.Add()
+                worksheet = CType(workbook.Sheets(1), Excel.Worksheet)
 
                 ' Build export columns
                 Dim exportColumns As New List(Of DataColumn)
@@ -1624,6 +1640,7 @@ Public Class kyc
                     ReleaseObject(worksheet)
                     ReleaseObject(workbook)
                     ReleaseObject(excelApp)
+                    excelApp = Nothing
 
 
                     Dim processInfo As New ProcessStartInfo()
@@ -1651,6 +1668,13 @@ Public Class kyc
             End Using
 
         Catch ex As Exception
+            If excelApp IsNot Nothing Then
+                If workbook IsNot Nothing Then workbook.Close(False)
+                excelApp.Quit()
+                ReleaseObject(worksheet)
+                ReleaseObject(workbook)
+                ReleaseObject(excelApp)
+            End If
             lblstatusreport.Visible = False
             MessageBox.Show($"Error generating KYC report:" & vbCrLf & vbCrLf &
                             ex.Message,
@@ -1766,7 +1790,18 @@ Public Class kyc
         saveDialog.FileName = $"Complete_KYC_Data_{currentDate}.xlsx"
 
         If saveDialog.ShowDialog() = DialogResult.OK Then
-            workbook.SaveAs(saveDialog.FileName)
+            Try
+                workbook.SaveAs(saveDialog.FileName)
+            Catch ex As Exception
+                workbook.Close(False)
+                excelApp.Quit()
+                ReleaseObject(worksheet)
+                ReleaseObject(workbook)
+                ReleaseObject(excelApp)
+                lblstatusreport.Visible = False
+                MessageBox.Show("Error saving Excel file: " & ex.Message, "Excel Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
             workbook.Close()
 
             excelApp.Quit()
