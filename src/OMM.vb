@@ -38,7 +38,7 @@ Public Class OMM
         Dim query As String = "SELECT BT.[Account No], BT.[Tran ID], BT.[Value Date], " &
                               "BN.[Name of the BO] AS [Office ID], " &
                               "('BPM,' || BN.[Name of the BO]) AS [Designation], " &
-                              "BT.Deposit, BT.Wdl, BT.[Trans Type], " &
+                              "IFNULL(BT.Deposit,0) AS Deposit, IFNULL(BT.Wdl,0) AS Wdl, BT.[Trans Type], " &
                               "(BN.[Name of the BO] || ' a/w ' || SC2.Value || '-' || SC1.Value) AS [Office Name] " &
                               "FROM BOTrans AS BT " &
                               "LEFT JOIN BOnamesck AS BN ON BT.[BO ID] = BN.[Facility ID] " &
