@@ -196,11 +196,11 @@ Public Class Ordinary
                     End If
                 End Using
 
-                ' BulkRef is today's row count plus one at insert time. With 4 rows already dated
-                ' today, the new row gets "5". It is stored as text, and the grid and export show
+                ' BulkRef is one more than today's highest BulkRef at insert time. With rows 1 to 4
+                ' already dated today, the new row gets "5". It is stored as text, and the grid and export show
                 ' it as written.
                 Dim bulkRef As Integer = 1
-                Dim getCountQuery As String = "SELECT COUNT(*) FROM Ordinary WHERE Date = @TodayDate"
+                Dim getCountQuery As String = "SELECT IFNULL(MAX(CAST(BulkRef AS INTEGER)), 0) FROM Ordinary WHERE Date = @TodayDate"
 
                 Using countCmd As New SQLiteCommand(getCountQuery, conn)
                     countCmd.Parameters.AddWithValue("@TodayDate", todayDate)
@@ -373,6 +373,8 @@ Public Class Ordinary
                     End Using
                 Catch ex As Exception
                     MessageBox.Show("Database Error during deletion: " & ex.Message, "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Finally
+                    Label11.Visible = False
                 End Try
             End Using
         End If
@@ -426,7 +428,7 @@ Public Class Ordinary
 
 
                 Dim bulkRef As Integer = 1
-                Dim getCountQuery As String = "SELECT COUNT(*) FROM Ordinary WHERE Date = @TodayDate"
+                Dim getCountQuery As String = "SELECT IFNULL(MAX(CAST(BulkRef AS INTEGER)), 0) FROM Ordinary WHERE Date = @TodayDate"
 
                 Using countCmd As New SQLiteCommand(getCountQuery, conn)
                     countCmd.Parameters.AddWithValue("@TodayDate", todayDate)
