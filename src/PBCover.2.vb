@@ -486,9 +486,11 @@ Partial Public Class PBCover
             schemeText &= " - FPB"
         End If
 
-        e.Graphics.DrawString(CBOffice1.Text.Trim(), New Font("Arial", fontOfficeSize, FontStyle.Bold), Brushes.Black, OfficeLeft + OffsetX, OfficeTop + OffsetY)
-        e.Graphics.DrawString(TBacc.Text.Trim(), New Font("Arial", fontAccountSize, FontStyle.Bold), Brushes.Black, AccountLeft + OffsetX, AccountTop + OffsetY)
-        e.Graphics.DrawString(schemeText, New Font("Arial", fontSchemeSize, FontStyle.Bold), Brushes.Black, SchemeLeft + OffsetX, SchemeTop + OffsetY)
+        Using fontOffice As New Font("Arial", fontOfficeSize, FontStyle.Bold), fontAccount As New Font("Arial", fontAccountSize, FontStyle.Bold), fontScheme As New Font("Arial", fontSchemeSize, FontStyle.Bold)
+            e.Graphics.DrawString(CBOffice1.Text.Trim(), fontOffice, Brushes.Black, OfficeLeft + OffsetX, OfficeTop + OffsetY)
+            e.Graphics.DrawString(TBacc.Text.Trim(), fontAccount, Brushes.Black, AccountLeft + OffsetX, AccountTop + OffsetY)
+            e.Graphics.DrawString(schemeText, fontScheme, Brushes.Black, SchemeLeft + OffsetX, SchemeTop + OffsetY)
+        End Using
         ' One cover is printed per Print call.
         e.HasMorePages = False
     End Sub
