@@ -248,7 +248,7 @@ Partial Public Class PBCover
 
         ' Only the current cell's value is copied, not the whole multi-cell selection.
         If e.Control AndAlso e.KeyCode = Keys.C AndAlso DgvSB5.Focused AndAlso DgvSB5.CurrentCell IsNot Nothing Then
-            If DgvSB5.CurrentCell.Value IsNot Nothing Then
+            If DgvSB5.CurrentCell.Value IsNot Nothing AndAlso DgvSB5.CurrentCell.Value.ToString() <> "" Then
                 Clipboard.Clear()
                 Clipboard.SetText(DgvSB5.CurrentCell.Value.ToString())
             End If
@@ -308,9 +308,9 @@ Partial Public Class PBCover
             For rowIndex As Integer = 0 To clipboardRows.Length - 1
                 Dim currentDgvRow As Integer = targetRowIndex + rowIndex
 
-                ' Rows.Count - 1 leaves out the grid's trailing new-row placeholder when user row
-                ' adding is on.
-                If currentDgvRow < DgvSB5.Rows.Count - 1 OrElse DgvSB5.AllowUserToAddRows Then
+                ' With user row adding on, the last row is the new-row placeholder, so a row is
+                ' added before it is filled.
+                If currentDgvRow < DgvSB5.Rows.Count OrElse DgvSB5.AllowUserToAddRows Then
                     If currentDgvRow >= DgvSB5.Rows.Count - 1 AndAlso DgvSB5.AllowUserToAddRows Then
                         DgvSB5.Rows.Add()
                     End If
