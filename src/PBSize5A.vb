@@ -30,6 +30,17 @@ Public Class PBSize5A
             Next
         Next
 
+        ' --- every saved value must be a number in the current locale ---
+        Dim number As Double
+        For Each tb As TextBox In {TBPW, TBPH, TBPR, TBPX, TBPY, TBOL, TBOT, TBOW, TBOH, TBAL, TBAT, TBAW, TBAH, TBSL, TBST, TBSW, TBSH, TBOF, TBAF, TBSF}
+            If Not Double.TryParse(tb.Text, number) Then
+                MessageBox.Show(tb.Name & " must be a number.", "SOLLAZA Help",
+                                MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                tb.Focus()
+                Exit Sub
+            End If
+        Next
+
         ' --- save data to DB ---
         Using conn As New SQLiteConnection(connectionString)
             conn.Open()
@@ -73,10 +84,9 @@ Public Class PBSize5A
         ' The same command is reused for every key, so the old parameters must go first or each
         ' call would add a second pair.
         cmd.Parameters.Clear()
-        ' Val reads only the leading number and uses "." as the decimal sign, so "12.5mm" is
-        ' stored as 12.5 and "abc" or "12,5" as 0 or 12. Text that is not a number is not
-        ' rejected.
-        cmd.Parameters.AddWithValue("@Value", Val(value))
+        ' The value is read with the current locale's decimal sign, the same one used when
+        ' the settings are loaded. BtnSave_Click has already checked that it is a number.
+        cmd.Parameters.AddWithValue("@Value", Double.Parse(value))
         cmd.Parameters.AddWithValue("@Key", key)
         cmd.ExecuteNonQuery()
     End Sub
