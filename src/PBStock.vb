@@ -141,8 +141,10 @@ Public Class PBStock
     Private Sub CBOffice1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles CBOffice1.KeyPress
         ' Handle Backspace, Delete and control keys automatically
         If e.KeyChar = Chr(8) OrElse Char.IsControl(e.KeyChar) Then
-            Exit Sub ' Do nothing - let normal behaviour happen
+            If e.KeyChar = Chr(8) Then CBOffice1.Tag = "Deleting"
+            Exit Sub ' Let normal behaviour happen
         End If
+        CBOffice1.Tag = Nothing
 
         Dim txt As String = e.KeyChar.ToString()
         Dim num As Integer
@@ -165,7 +167,10 @@ Public Class PBStock
     Private Sub CBOffice1_TextChanged(sender As Object, e As EventArgs) Handles CBOffice1.TextChanged
         ' Auto match logic
         If CBOffice1.Items.Count = 0 Then Exit Sub
-        If CBOffice1.Tag IsNot Nothing AndAlso CBOffice1.Tag.ToString() = "Deleting" Then Exit Sub
+        If CBOffice1.Tag IsNot Nothing AndAlso CBOffice1.Tag.ToString() = "Deleting" Then
+            CBOffice1.Tag = Nothing
+            Exit Sub
+        End If
 
         Dim txt As String = CBOffice1.Text.Trim()
         ' Clearing the text also clears the selection.
@@ -496,8 +501,8 @@ Public Class PBStock
         LoadPbstockToDgvSB5()
     End Sub
     ''' <summary>
-    ''' Records one SB5 passbook issue. TBDate must hold a dd-MM-yyyy date; ParseExact throws
-    ''' FormatException on anything else. The issue is refused unless the table already has at least
+    ''' Records one SB5 passbook issue. TBDate must hold a dd-MM-yyyy date; anything else is
+    ''' refused with a message. The issue is refused unless the table already has at least
     ''' one row and the balance on or before the issue date is above zero.
     ''' </summary>
     Private Sub SavePBStock()
@@ -508,7 +513,13 @@ Public Class PBStock
             Con.Open()
 
             ' Parse the input date
-            Dim enteredDate As String = DateTime.ParseExact(TBDate.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture).ToString("yyyy-MM-dd")
+            Dim parsedDate As DateTime
+            If Not DateTime.TryParseExact(TBDate.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) Then
+                MsgBox("Invalid date format. Please enter the date in DD-MM-YYYY format.", MsgBoxStyle.Exclamation)
+                TBDate.Focus()
+                Exit Sub
+            End If
+            Dim enteredDate As String = parsedDate.ToString("yyyy-MM-dd")
             Dim accNum As String = TBacc.Text.Trim()
 
             ' NEW PB: Prevent duplicate new account
@@ -621,7 +632,13 @@ Public Class PBStock
             Con.Open()
 
             ' Parse the input date
-            Dim enteredDate As String = DateTime.ParseExact(TBDate1.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture).ToString("yyyy-MM-dd")
+            Dim parsedDate As DateTime
+            If Not DateTime.TryParseExact(TBDate1.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) Then
+                MsgBox("Invalid date format. Please enter the date in DD-MM-YYYY format.", MsgBoxStyle.Exclamation)
+                TBDate1.Focus()
+                Exit Sub
+            End If
+            Dim enteredDate As String = parsedDate.ToString("yyyy-MM-dd")
             Dim accNum As String = TBacc1.Text.Trim()
 
             ' NEW PB: Prevent duplicate new account
@@ -653,7 +670,7 @@ Public Class PBStock
             ' Select Balance from the latest Date1 on or before entered date
             Dim precedingBalance As Object = Nothing
             Using PrecedingCmd As New SQLiteCommand(
-    "SELECT Balance FROM PBStock1 WHERE Date1 <= @CurrentDate ORDER BY Date1 DESC, ID DESC LIMIT 1", Con)
+    "SELECT Balance FROM PBStock1 WHERE Date1 <= @CurrentDate ORDER BY Date1 DESC, CASE WHEN Receipt > 0 THEN 0 ELSE 1 END DESC, ID DESC LIMIT 1", Con)
                 PrecedingCmd.Parameters.AddWithValue("@CurrentDate", enteredDate)
                 precedingBalance = PrecedingCmd.ExecuteScalar()
             End Using
@@ -869,7 +886,7 @@ Public Class PBStock
 
         ' Hide ID and Date1
         If DgvSB5.Columns("ID") IsNot Nothing Then DgvSB5.Columns("ID").Visible = False
-        ' Date1 stays bound while hidden, so grid saves write it back unchanged.
+        ' Date1 stays bound while hidden; grid saves set it from Date for new and edited rows.
         If DgvSB5.Columns("Date1") IsNot Nothing Then DgvSB5.Columns("Date1").Visible = False
 
         DgvSB5.RowHeadersVisible = False
@@ -1175,7 +1192,15 @@ Public Class PBStock
                         ' The DataSource is the DataTable filled by LoadPBStock1ToDgvSB5A. Its row
                         ' states decide which statements run.
                         Dim tbl As DataTable = CType(DgvSB5A.DataSource, DataTable)
-                        If tbl IsNot Nothing Then adapter.Update(tbl)
+                        If tbl IsNot Nothing Then
+                            For Each r As DataRow In tbl.Rows
+                                If r.RowState = DataRowState.Added OrElse r.RowState = DataRowState.Modified Then
+                                    Dim d As DateTime
+                                    If DateTime.TryParseExact(r("Date").ToString().Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then r("Date1") = d.ToString("yyyy-MM-dd")
+                                End If
+                            Next
+                            adapter.Update(tbl)
+                        End If
                     End Using
                 End Using
 
@@ -1213,7 +1238,15 @@ Public Class PBStock
                 Using adapter As New SQLiteDataAdapter(Qry, Con)
                     Using builder As New SQLiteCommandBuilder(adapter)
                         Dim tbl As DataTable = CType(DgvSB5.DataSource, DataTable)
-                        If tbl IsNot Nothing Then adapter.Update(tbl)
+                        If tbl IsNot Nothing Then
+                            For Each r As DataRow In tbl.Rows
+                                If r.RowState = DataRowState.Added OrElse r.RowState = DataRowState.Modified Then
+                                    Dim d As DateTime
+                                    If DateTime.TryParseExact(r("Date").ToString().Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then r("Date1") = d.ToString("yyyy-MM-dd")
+                                End If
+                            Next
+                            adapter.Update(tbl)
+                        End If
                     End Using
                 End Using
             End Using
