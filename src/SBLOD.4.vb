@@ -328,7 +328,7 @@ Partial Public Class SBLOD
                     command.Parameters.AddWithValue("@rawEntryDate", entryDateBox.Text.Trim())
                     ' T2 keeps the entry date as yyyy/MM/dd, so a plain text sort on T2 is
                     ' chronological. [Entry Date] keeps the text exactly as typed.
-                    command.Parameters.AddWithValue("@formattedEntryDate", entryDate.ToString("yyyy/MM/dd")) ' Value for T2
+                    command.Parameters.AddWithValue("@formattedEntryDate", entryDate.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture)) ' Value for T2
                     command.Parameters.AddWithValue("@office", officeCombo.Text.Trim())
                     command.Parameters.AddWithValue("@receiptDate", receiptDateBox.Text.Trim())
                     command.Parameters.AddWithValue("@accNo", accountNoBox.Text.Trim())
@@ -430,7 +430,7 @@ Partial Public Class SBLOD
                 Using command As New SQLiteCommand(pquery, conn)
                     command.Parameters.AddWithValue("@slNo", slNo.ToString())
                     command.Parameters.AddWithValue("@rawEntryDate", entryDateBox.Text.Trim())
-                    command.Parameters.AddWithValue("@formattedEntryDate", entryDate.ToString("yyyy/MM/dd")) ' Value for T2
+                    command.Parameters.AddWithValue("@formattedEntryDate", entryDate.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture)) ' Value for T2
                     command.Parameters.AddWithValue("@office", officeCombo.Text.Trim())
                     command.Parameters.AddWithValue("@receiptDate", receiptDateBox.Text.Trim())
                     command.Parameters.AddWithValue("@accNo", accountNoBox.Text.Trim())
