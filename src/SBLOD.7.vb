@@ -63,28 +63,34 @@ Partial Public Class SBLOD
             End Using
         Catch ex As Exception
             MsgBox("Database configuration check error: " & ex.Message, vbCritical)
+            LB1.Visible = False
             Exit Sub
         End Try
 
         ' Validate entries
         If String.IsNullOrWhiteSpace(ho) Then
             MsgBox("HO data is not available. Goto Office Configuration module and Update your HO Name.", vbCritical, "Configuration Missing")
+            LB1.Visible = False
             Exit Sub
         End If
 
         If String.IsNullOrWhiteSpace(office2) Then
             MsgBox("Your office name is not available, Goto Office Configuration module and update your office name.", vbCritical, "Configuration Missing")
+            LB1.Visible = False
             Exit Sub
         End If
 
         ' Get header text
         Dim headerText As String = $"List of SB Documents to {ho} from {office2} datad {dateText}"
+        Dim excelApp As Microsoft.Office.Interop.Excel.Application = Nothing
+        Dim workbook As Microsoft.Office.Interop.Excel.Workbook = Nothing
+        Dim worksheet As Microsoft.Office.Interop.Excel.Worksheet = Nothing
 
         Try
             ' Initialize Excel
-            Dim excelApp As New Microsoft.Office.Interop.Excel.Application()
-            Dim workbook As Microsoft.Office.Interop.Excel.Workbook = excelApp.Workbooks.Add()
-            Dim worksheet As Microsoft.Office.Interop.Excel.Worksheet = workbook.Sheets(1)
+            excelApp = New Microsoft.Office.Interop.Excel.Application()
+            workbook = excelApp.Workbooks.Add()
+            worksheet = workbook.Sheets(1)
 
             ' Create header
             worksheet.Cells(1, 1) = headerText
@@ -212,6 +218,7 @@ Partial Public Class SBLOD
                 MsgBox("Excel file created successfully.", vbInformation)
                 LB1.Visible = False
             Else
+                LB1.Visible = False
                 workbook.Close(SaveChanges:=False)
                 excelApp.Quit()
 
@@ -223,6 +230,15 @@ Partial Public Class SBLOD
 
         Catch ex As Exception
             MsgBox("Error exporting to Excel: " & ex.Message, vbCritical)
+            LB1.Visible = False
+            Try
+                If workbook IsNot Nothing Then workbook.Close(SaveChanges:=False)
+                If excelApp IsNot Nothing Then excelApp.Quit()
+            Catch
+            End Try
+            ReleaseObject(worksheet)
+            ReleaseObject(workbook)
+            ReleaseObject(excelApp)
         End Try
     End Sub
     ''' <summary>
