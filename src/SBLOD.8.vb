@@ -388,6 +388,7 @@ Partial Public Class SBLOD
         ' This local conStr hides the form's field, so export always reads SOLLAZA.db in the
         ' application's startup folder, whatever the grids were loaded from.
         Dim conStr As String = "Data Source=" & Application.StartupPath & "\SOLLAZA.db;Version=3;"
+        Dim excelApp As Microsoft.Office.Interop.Excel.Application = Nothing
 
         Try
             Using conn As New SQLiteConnection(conStr)
@@ -431,7 +432,7 @@ Partial Public Class SBLOD
                 Dim headerName As String = String.Format("{0} of {1}", registerTitle, officeName)
 
                 ' Export to Excel
-                Dim excelApp As New Microsoft.Office.Interop.Excel.Application
+                excelApp = New Microsoft.Office.Interop.Excel.Application
                 Dim excelBook As Microsoft.Office.Interop.Excel.Workbook = excelApp.Workbooks.Add
                 Dim excelWorksheet As Microsoft.Office.Interop.Excel.Worksheet = excelBook.Sheets(1)
 
@@ -486,6 +487,7 @@ Partial Public Class SBLOD
                     ReleaseObject(excelWorksheet)
                     ReleaseObject(excelBook)
                     ReleaseObject(excelApp)
+                    excelApp = Nothing
 
                     ' UseShellExecute opens the saved workbook with whatever program Windows
                     ' associates with .xlsx.
@@ -501,9 +503,19 @@ Partial Public Class SBLOD
                     ReleaseObject(excelWorksheet)
                     ReleaseObject(excelBook)
                     ReleaseObject(excelApp)
+                    excelApp = Nothing
                 End If
             End Using
         Catch ex As Exception
+            If excelApp IsNot Nothing Then
+                Try
+                    excelApp.DisplayAlerts = False
+                    excelApp.Quit()
+                Catch
+                End Try
+                ReleaseObject(excelApp)
+                excelApp = Nothing
+            End If
             MsgBox("Error exporting " & tableName & " to Excel: " & ex.Message, vbCritical, "Export Error")
         End Try
     End Sub
