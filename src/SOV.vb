@@ -301,6 +301,7 @@ Public Class SOV
             Using con As New SQLiteConnection(csp)
                 con.Open()
                 Using sqlTran = con.BeginTransaction()
+                    Dim committed As Boolean = False
                     Try
                         xlApp = New Excel.Application()
                         xlWb = xlApp.Workbooks.Open(fPath)
@@ -405,6 +406,7 @@ Public Class SOV
                         ' of those steps opens its own connection to SOLLAZA.db and must see the
                         ' imported rows.
                         sqlTran.Commit()
+                        committed = True
 
                         ' ProgressBar to 50 after Row loop - Merging logic
                         ProgressBar1.Value = 50
@@ -445,7 +447,8 @@ Public Class SOV
                         voucher.Show()                  ' Usko display kiya
 
                     Catch ex As Exception
-                        sqlTran.Rollback() : Throw
+                        If Not committed Then sqlTran.Rollback()
+                        Throw
                     End Try
                 End Using
             End Using
@@ -653,15 +656,16 @@ Public Class SOV
 
                 ' This compares every pair of deposit rows. Two rows merge only when account,
                 ' scheme and the first 10 to 18 digit run in their remarks all match. dtAll is
-                ' filled once, so rows deleted here still take part in later comparisons within
-                ' this loop.
+                ' filled once and kept in step with each merge, so deleted rows are skipped in
+                ' later comparisons within this loop.
                 For i As Integer = 0 To dtAll.Rows.Count - 2
                     For j As Integer = i + 1 To dtAll.Rows.Count - 1
                         Dim r1 As DataRow = dtAll.Rows(i)
                         Dim r2 As DataRow = dtAll.Rows(j)
 
                         ' Safety guard: Bulk RD se koi bhi merge nahi hoga
-                        If r1("Account No").ToString <> "Bulk RD" AndAlso
+                        If r1.RowState <> DataRowState.Deleted AndAlso r2.RowState <> DataRowState.Deleted AndAlso
+               r1("Account No").ToString <> "Bulk RD" AndAlso
                r2("Account No").ToString <> "Bulk RD" AndAlso
                r1("Account No").ToString = r2("Account No").ToString AndAlso
                r1("Scheme").ToString = r2("Scheme").ToString Then
@@ -701,6 +705,7 @@ Public Class SOV
                                     cmd.Parameters.AddWithValue("@ID", CLng(sourceRow("rowid")))
                                     cmd.ExecuteNonQuery()
                                 End Using
+                                sourceRow("Deposit") = d1 + d2
 
                                 ' Delete the target row as it is fully merged
                                 Using cmd As New SQLiteCommand("DELETE FROM SOTransTemp" & vbCrLf &
@@ -709,6 +714,7 @@ Public Class SOV
                                     cmd.Parameters.AddWithValue("@ID", CLng(targetRow("rowid")))
                                     cmd.ExecuteNonQuery()
                                 End Using
+                                targetRow.Delete()
                             End If
                         End If
                     Next
@@ -822,6 +828,8 @@ Public Class SOV
                 da.Fill(dt)
             End Using
 
+            Dim removedIds As New HashSet(Of String)
+
             For Each row As DataRow In dt.Rows
 
                 If row("Remarks").ToString().ToUpper().Contains("CLOSURE") Then
@@ -832,6 +840,7 @@ Public Class SOV
                     For Each r2 As DataRow In dt.Rows
 
                         If row("rowid").ToString() <> r2("rowid").ToString() AndAlso
+               Not removedIds.Contains(r2("rowid").ToString()) AndAlso
                r2("Account No").ToString() = accNo AndAlso
                r2("Scheme").ToString() = scheme Then
 
@@ -866,6 +875,7 @@ Public Class SOV
                             "@ID", r2("rowid"))
                                     cmd.ExecuteNonQuery()
                                 End Using
+                                removedIds.Add(r2("rowid").ToString())
 
                                 Exit For
 
@@ -1087,6 +1097,7 @@ Public Class SOV
                 con.Open()
 
                 Using tran As SQLiteTransaction = con.BeginTransaction()
+                    Dim committed As Boolean = False
                     Try
                         ' 1. SOTrans1 ko Saaf karein 
                         Dim deleteSOTrans1 As String = "DELETE FROM SOTrans1"
@@ -1111,6 +1122,7 @@ Public Class SOV
                             ' The insert is committed before the voucher dialog opens, so the rows
                             ' are already in SOTrans1 while it is shown.
                             tran.Commit()
+                            committed = True
 
                             If count > 0 Then
                                 MessageBox.Show(count & " transactions fetched from DB.", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1124,7 +1136,7 @@ Public Class SOV
                         End Using
 
                     Catch ex As Exception
-                        tran.Rollback()
+                        If Not committed Then tran.Rollback()
                         Throw ex
                     End Try
                 End Using
