@@ -131,6 +131,7 @@ Public Class Silent
                         Dim totalRecordsDeleted As Integer = recordsDeleted + recordsDeleted2
                         MessageBox.Show($"Successfully wiped both tables clean.{vbCrLf}{totalRecordsDeleted} total records removed ({recordsDeleted} from Last Balance, {recordsDeleted2} from Silent).",
                                         "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        LoadSilentData()
 
                     End Using
                 End Using
@@ -216,6 +217,9 @@ Public Class Silent
                                         ' Pads short rows to 23 entries so the fixed indexes read
                                         ' below, up to 22 for the BO name, exist.
                                         ReDim Preserve fields(22)
+                                        For p = 0 To 22
+                                            If fields(p) Is Nothing Then fields(p) = ""
+                                        Next
                                     End If
 
                                     ' --- RECORD VALIDATION ---
@@ -339,7 +343,7 @@ Public Class Silent
 
                                             ' 6. Prepare and Insert Record
                                             Dim rawBO = fields(22).Trim()
-                                            Dim finalBO As String = tInfo.TextInfo.ToTitleCase(rawBO.ToLower()).Replace("So", "SO")
+                                            Dim finalBO As String = Regex.Replace(tInfo.TextInfo.ToTitleCase(rawBO.ToLower()), "\bSo\b", "SO")
 
                                             cmd.Parameters("@SNO").Value = serialNo
                                             cmd.Parameters("@ACC").Value = rawAcc
@@ -1411,6 +1415,15 @@ Public Class Silent
             MsgBox("Silent table data exported successfully!", vbInformation + vbOKOnly, "Export Complete")
 
         Catch ex As Exception
+            If excelApp IsNot Nothing Then
+                Try
+                    If Not excelApp.Visible Then
+                        If excelWb IsNot Nothing Then excelWb.Close(False)
+                        excelApp.Quit()
+                    End If
+                Catch
+                End Try
+            End If
             MsgBox("Excel Driver Interruption: " & ex.Message, vbCritical + vbOKOnly, "Export Failure")
         Finally
             Me.Cursor = Cursors.Default
