@@ -291,10 +291,10 @@ Partial Public Class SplEB
                                               "WHERE AccountNo IN (SELECT AccountNo FROM TempAccounts)"
 
                     ' The WHERE clause matches every staged account, so rows inserted just above
-                    ' are counted here as well.
+                    ' are subtracted from the count.
                     Dim updateCount As Integer = 0
                     Using cmdUpdate As New SQLiteCommand(sqlUpdate, conn, tr)
-                        updateCount = cmdUpdate.ExecuteNonQuery()  ' Returns count of refreshed existing accounts
+                        updateCount = cmdUpdate.ExecuteNonQuery() - insertCount  ' Returns count of refreshed existing accounts
 
                     End Using
 
@@ -524,6 +524,7 @@ Partial Public Class SplEB
             End If
 
         Catch ex As Exception
+            MsgBox("Error loading previous entries: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
