@@ -36,7 +36,7 @@ Partial Public Class SplEB
                 ' Header
                 Dim rngHeader = xlSheet.Range(xlSheet.Cells(currentRow, 1), xlSheet.Cells(currentRow, 15))
                 rngHeader.Merge()
-                rngHeader.Value = "List of PBs not recceived for interest posting from " & boName & " BO"
+                rngHeader.Value = If(isReceived, "List of PBs received for interest posting from ", "List of PBs not recceived for interest posting from ") & boName & " BO"
                 rngHeader.HorizontalAlignment = -4108
                 rngHeader.Font.Bold = True
                 rngHeader.Font.Size = 11
