@@ -324,7 +324,7 @@ Partial Public Class SplEB
         End Try
         ' ==============================================================================
 
-        Dim ofd As New OpenFileDialog()
+        Using ofd As New OpenFileDialog()
         ofd.Multiselect = True
         ofd.Filter = "Text Files (*.txt)|*.txt"
         ofd.Title = "Select Transaction Inquiry Reports"
@@ -493,6 +493,7 @@ Partial Public Class SplEB
                 lblStatus.Text = "Ready"
             End Try
         End If
+        End Using
     End Sub
 
 #End Region
