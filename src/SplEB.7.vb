@@ -53,15 +53,15 @@ Partial Public Class SplEB
                 Dim isAppLaunchNewCycle As Boolean = False
                 ' Tstaus holds a single row of stamps at rowid 1, with one text column per GL
                 ' code. Each column is set to the day's date in dd-MM-yyyy form after an import of
-                ' that type. Only the 30001 value decides the purge below.
+                ' that type. The purge below runs only when neither value is today's date.
                 Using checkCmd As New SQLiteCommand("SELECT [30001], [30042] FROM Tstaus WHERE rowid = 1", conn)
                     Using reader As SQLiteDataReader = checkCmd.ExecuteReader()
                         If reader.Read() Then
                             Dim recDt1 As String = reader("30001").ToString()
                             Dim recDt2 As String = reader("30042").ToString()
 
-                            ' If the SB column lacks the current execution timestamp
-                            If recDt1 <> lastAppDate Then
+                            ' If neither column carries the current execution timestamp
+                            If recDt1 <> lastAppDate AndAlso recDt2 <> lastAppDate Then
                                 isAppLaunchNewCycle = True
                             End If
                         Else
@@ -76,7 +76,7 @@ Partial Public Class SplEB
                 If isAppLaunchNewCycle Then
                     lblStatus.Text = "Purging old transaction staging data..."
                     Application.DoEvents()
-                    ' The purge runs at most once per day and is keyed on the 30001 stamp. A later
+                    ' The purge runs at most once per day and is keyed on both stamps. A later
                     ' import on the same day adds to TempTrans instead of wiping it, which is how
                     ' SB and SSA files staged in separate runs end up together. It also runs
                     ' before the file checks below. A rejected batch therefore still leaves
@@ -112,9 +112,9 @@ Partial Public Class SplEB
                 ' =========================================================================
                 ' Extended Verification: SB and SSA Metadata Classifier Parsing (Array Support)
                 ' =========================================================================
-                Dim hasType1 As Boolean = allText.Contains("GL SBHEAD CODE") AndAlso allText.Contains("30001")
+                Dim hasType1 As Boolean = Regex.IsMatch(allText, "GL SBHEAD CODE[^\d\r\n]*30001(?!\d)")
                 ' A file containing both codes sets both flags.
-                Dim hasType2 As Boolean = allText.Contains("GL SBHEAD CODE") AndAlso allText.Contains("30042")
+                Dim hasType2 As Boolean = Regex.IsMatch(allText, "GL SBHEAD CODE[^\d\r\n]*30042(?!\d)")
 
                 ' Validation Gate: Look for the required GL SBHEAD CODE metadata field entry
                 If Not (hasType1 OrElse hasType2) Then
@@ -313,7 +313,7 @@ Partial Public Class SplEB
 
             lblStatus.Text = "Import Completed"
             ProgressBar1.Value = ProgressBar1.Maximum
-            MsgBox($"{memoryCounters.Count - 2} Unique Account Balances Imported Successfully.", MsgBoxStyle.Information, "Process Finished")
+            MsgBox($"{memoryCounters.Count} Unique Account Balances Imported Successfully.", MsgBoxStyle.Information, "Process Finished")
 
         Catch ex As Exception
             ' Work already committed, including the purge and staged rows, stays in place when a
@@ -346,9 +346,8 @@ Partial Public Class SplEB
                 End Using
             End Using
         Catch ex As Exception
-            ' Any error, including a bad column name, returns False. The account is then treated
-            ' as not received and gets staged.
-            Return False
+            ' Any error, including a bad column name, is passed on to the caller.
+            Throw
         End Try
     End Function
 
@@ -626,7 +625,8 @@ Partial Public Class SplEB
                         Dim currentBranchOriginal As String = branchList(i)
 
                         ' Cleanse the raw BOName before entering the heading title format
-                        Dim cleanNameTemp As String = currentBranchOriginal.ToUpper().Replace(" BO", "").Trim()
+                        Dim cleanNameTemp As String = currentBranchOriginal.ToUpper().Trim()
+                        If cleanNameTemp.EndsWith(" BO") Then cleanNameTemp = cleanNameTemp.Substring(0, cleanNameTemp.Length - 3).Trim()
 
                         ' Convert the cleaned string to title case (e.g., RUDRAPRAYAG -> Rudraprayag)
                         Dim cleanCase As String = New CultureInfo("en-US", False).TextInfo.ToTitleCase(cleanNameTemp.ToLower())
