@@ -88,7 +88,8 @@ Partial Public Class SplEB
                         Dim currentOfficeName As String = offices(officeIndex) ' This is the original name from DB
 
                         ' Apply your exact required formatting for the Paragraph title
-                        Dim processedText As String = currentOfficeName.ToUpper().Replace(" BO", "").Trim()
+                        Dim processedText As String = currentOfficeName.ToUpper().Trim()
+                        If processedText.EndsWith(" BO") Then processedText = processedText.Substring(0, processedText.Length - 3).Trim()
                         ' Example: "rampur bo" becomes "RAMPUR BO", then "RAMPUR", then "Rampur".
                         ' The fixed en-US culture with user overrides off keeps the casing the
                         ' same on every machine.
@@ -409,7 +410,7 @@ Partial Public Class SplEB
             Dim counter As Integer = 0
 
             lblLetter.Text = "Generating letters..."
-            Application.DoEvents()
+            lblLetter.Refresh()
 
             ' 3. Mail Merge Logic
             Using mergedDocument As New RichTextBox()
@@ -424,7 +425,7 @@ Partial Public Class SplEB
                                 While r.Read()
                                     Dim accNoText As String = r("AccountNo").ToString().Trim()
                                     lblLetter.Text = "Processing : " & accNoText
-                                    Application.DoEvents()
+                                    lblLetter.Refresh()
 
                                     ' 1. Template File Loading
                                     tempDoc.LoadFile(templatePath, RichTextBoxStreamType.RichText)
