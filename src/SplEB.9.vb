@@ -288,6 +288,11 @@ Partial Public Class SplEB
             MsgBox("SplErrorBook table (All 8 Columns) exported successfully!", MsgBoxStyle.Information, "Export Complete")
 
         Catch ex As Exception
+            ' A hidden instance left over from a failed export is closed without saving.
+            If xlApp IsNot Nothing AndAlso Not xlApp.Visible Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+            End If
             MsgBox("Excel Driver Interruption: " & ex.Message, MsgBoxStyle.Critical, "Export Failure")
         Finally
             ' Restore cursor and release COM objects
@@ -398,6 +403,11 @@ Partial Public Class SplEB
             ' Screen redraw was turned off above, so it is switched back on before the error
             ' message, in case the workbook was already created.
             If xlApp IsNot Nothing Then xlApp.ScreenUpdating = True
+            ' A hidden instance left over from a failed export is closed without saving.
+            If xlApp IsNot Nothing AndAlso Not xlApp.Visible Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+            End If
             MsgBox("Excel Export Error: " & ex.Message, MsgBoxStyle.Critical, "Export Failure")
         Finally
             ' Restore cursor and release COM objects
