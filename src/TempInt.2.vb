@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.Data.SQLite
 Imports System.IO
 
@@ -98,11 +99,11 @@ Public Class TempInt
 
                             ' Turns a number written as a float back into digits, e.g.
                             ' "123456789.0" becomes "123456789".
+                            excelAcc = excelAcc.Replace("""", "").Replace(" ", "")
+
                             If excelAcc.EndsWith(".0") Then
                                 excelAcc = excelAcc.Substring(0, excelAcc.Length - 2)
                             End If
-
-                            excelAcc = excelAcc.Replace("""", "").Replace(" ", "")
 
                             ' Restores one leading zero lost to a numeric cell, e.g. 9 digits
                             ' "123456789" becomes "0123456789" and 11 digits become 12. Other
@@ -245,7 +246,7 @@ Public Class TempInt
                                 row.Cells("Date of Receipt").Style.BackColor = Color.Red
                                 row.Cells("Date of Receipt").Style.ForeColor = Color.White
 
-                                If status = "INVALID" Then
+                                If status = "INVALID" OrElse status = "INVALID ACCOUNT + DATE" Then
                                     row.Cells("Status").Value = "INVALID ACCOUNT + DATE"
                                 Else
                                     row.Cells("Status").Value = "INVALID DATE"
@@ -377,6 +378,7 @@ Public Class TempInt
 
             Dim connStr As String = "Data Source=" & Application.StartupPath & "\SOLLAZA.db;Version=3;"
             Dim totalRows As Integer = 0
+            Dim transferred As New List(Of String())
 
             Using conn As New SQLiteConnection(connStr)
                 conn.Open()
@@ -397,6 +399,8 @@ Public Class TempInt
                                         Globalization.CultureInfo.InvariantCulture,
                                         Globalization.DateTimeStyles.None,
                                         is_date_valid) Then
+
+                                    transferred.Add(New String() {accNo, reader("Date of Receipt").ToString()})
 
                                     Dim updateSql As String =
                                 "UPDATE MasterTable SET [" & colName.Replace("]", "]]") & "] = @dt WHERE AccountNo=@acc"
@@ -421,10 +425,16 @@ Public Class TempInt
 
                     ' This runs in the same transaction as the updates. If any update throws,
                     ' Commit is never reached, so neither the updates nor this delete are kept.
-                    Dim deleteSql As String = "DELETE FROM TempInt WHERE Status='VALID'"
+                    Dim deleteSql As String = "DELETE FROM TempInt WHERE Status='VALID' AND AccountNo=@acc AND [Date of Receipt]=@dt"
 
                     Using delCmd As New SQLiteCommand(deleteSql, conn, tr)
-                        delCmd.ExecuteNonQuery()
+                        delCmd.Parameters.Add("@acc", DbType.String)
+                        delCmd.Parameters.Add("@dt", DbType.String)
+                        For Each t As String() In transferred
+                            delCmd.Parameters("@acc").Value = t(0)
+                            delCmd.Parameters("@dt").Value = t(1)
+                            delCmd.ExecuteNonQuery()
+                        Next
                     End Using
 
                     tr.Commit()
@@ -454,8 +464,11 @@ Public Class TempInt
             "Data Source=" & Application.StartupPath & "\SOLLAZA.db;Version=3;"
             Using conn As New SQLiteConnection(connStr)
                 conn.Open()
-                Dim res As Object = New SQLiteCommand(
-                "SELECT Value FROM SystemConfig WHERE [Key]='WorkingFY' LIMIT 1", conn).ExecuteScalar()
+                Dim res As Object
+                Using cfgCmd As New SQLiteCommand(
+                "SELECT Value FROM SystemConfig WHERE [Key]='WorkingFY' LIMIT 1", conn)
+                    res = cfgCmd.ExecuteScalar()
+                End Using
                 If res IsNot Nothing AndAlso Not IsDBNull(res) Then
                     Dim workFY As String = res.ToString().Trim()
                     txtWorkingFY.Text = workFY
