@@ -170,14 +170,14 @@ Public Class TempInt
                             End If
 
                             ' Clean account number
+                            acc = acc.Replace("""", "")
+                            acc = acc.Replace(" ", "")
+
                             If acc.EndsWith(".0") Then
                                 ' Example: "123456789.0" becomes "123456789". This runs before the
                                 ' length check, so the padding sees the trimmed value.
                                 acc = acc.Substring(0, acc.Length - 2)
                             End If
-
-                            acc = acc.Replace("""", "")
-                            acc = acc.Replace(" ", "")
 
                             ' One leading zero pads 9 or 11 characters to 10 or 12, e.g.
                             ' "123456789" to "0123456789". Other lengths are kept as they are.
@@ -436,7 +436,7 @@ Public Class TempInt
                             row.Cells("Date of Receipt").Style.ForeColor = Color.White
 
                             ' Update Status text for consistency
-                            If status = "INVALID" Then
+                            If status = "INVALID" OrElse status = "INVALID ACCOUNT + DATE" Then
 
                                 ' This changes only the grid's DataTable; the TempInt row keeps
                                 ' its stored status until a save rewrites it. Since a save writes
@@ -635,6 +635,7 @@ Public Class TempInt
             "Data Source=" & Application.StartupPath & "\SOLLAZA.db;Version=3;"
 
             Dim counter As Integer = 0
+            Dim badDateRows As New List(Of String())
 
             Using mycon As New SQLiteConnection(path)
 
@@ -700,6 +701,10 @@ upd, mycon, trans)
 
                                     End Using
 
+                                Else
+
+                                    badDateRows.Add({acc, dtVal})
+
                                 End If
 
                             Loop
@@ -708,13 +713,25 @@ upd, mycon, trans)
 
                     End Using
 
+                    For Each bad As String() In badDateRows
+                        Using mcmd As New SQLiteCommand(
+                        "UPDATE TempInt SET Status='INVALID DATE' " &
+                        "WHERE Status='VALID' AND AccountNo=@acc AND TRIM([Date of Receipt])=@dt",
+                        mycon, trans)
+                            mcmd.Parameters.AddWithValue("@acc", bad(0))
+                            mcmd.Parameters.AddWithValue("@dt", bad(1))
+                            mcmd.ExecuteNonQuery()
+                        End Using
+                    Next
+
                     ' Clear valid rows after transfer
                     Dim cleanSql As String =
                     "DELETE FROM TempInt " &
                     "WHERE Status='VALID'"
 
-                    ' Every VALID row is deleted, including ones skipped for a bad date or an
-                    ' already filled column. Only non-VALID rows stay in TempInt for correction.
+                    ' Every VALID row is deleted, including ones skipped for an already filled
+                    ' column. Rows skipped for a bad date were marked INVALID DATE above, so they
+                    ' stay in TempInt with the other non-VALID rows for correction.
                     Using cmd As New SQLiteCommand(
                     cleanSql, mycon, trans)
 
@@ -793,6 +810,7 @@ upd, mycon, trans)
                 ' With no WorkingFY entry the box is left empty, and import and transfer refuse to
                 ' run until a year is typed. An edited value is not written back to SystemConfig.
                 Dim cfgValue As Object = cfgCmd.ExecuteScalar
+                cfgCmd.Dispose()
 
                 If cfgValue IsNot Nothing AndAlso
                Not IsDBNull(cfgValue) Then
