@@ -339,9 +339,9 @@ Partial Public Class SplEB
             End Using
 
             ' Step 2: Execute a final audit pass to identify any persistent discrepancies
-            Dim countQuery As String = "SELECT COUNT(*) FROM TempTrans WHERE DLT <> MDLT"
-            ' This compares text, not dates. A row where either column is NULL is not counted,
-            ' because NULL <> x is not true in SQLite. Unparseable dates stay counted.
+            Dim countQuery As String = "SELECT COUNT(*) FROM TempTrans WHERE DLT IS NOT MDLT"
+            ' This compares text, not dates. IS NOT compares NULL as a value, so a row with only
+            ' one of the two NULL is counted, as frmDataEntry lists it. Unparseable dates stay counted.
             Using countCmd As New SQLite.SQLiteCommand(countQuery, conn)
                 unmatchedCount = Convert.ToInt32(countCmd.ExecuteScalar())
             End Using
@@ -351,8 +351,8 @@ Partial Public Class SplEB
 
         ' Step 3: Handle unmatched rows count
         If unmatchedCount > 0 Then
-            ' Up to 10 mismatches opens the data entry form and then carries on. Letters are
-            ' produced after the dialog closes, without counting again. More than 10 stops the
+            ' Up to 10 mismatches opens the data entry form and carries on once it is saved. Letters
+            ' are produced after the dialog closes, without counting again. More than 10 stops the
             ' run.
             If unmatchedCount <= 10 Then
                 MsgBox("Found " & unmatchedCount & " transaction(s) where DLT and MDLT dates do not match." & vbCrLf &
@@ -361,7 +361,7 @@ Partial Public Class SplEB
 
                 Using frm As New frmDataEntry()
                     frm.ConnectionString = cString
-                    frm.ShowDialog()
+                    If frm.ShowDialog() <> DialogResult.OK Then Return
                 End Using
             Else
                 MsgBox("Warning: DLT and BAT data do not match for " & unmatchedCount & " rows." & vbCrLf & vbCrLf &

@@ -27,9 +27,9 @@ Public Class frmDataEntry
         Try
             Using con As New SQLiteConnection(ConnectionString)
                 con.Open()
-                ' Rows where DLT or MDLT is NULL compare as NULL in SQLite, so they are not
+                ' IS NOT compares NULL as a value, so a row with only one of DLT or MDLT NULL is
                 ' listed.
-                Dim sql As String = "SELECT AccountNo, Name, Amount, DLT, MDLT, BAT FROM TempTrans WHERE DLT <> MDLT"
+                Dim sql As String = "SELECT AccountNo, Name, Amount, DLT, MDLT, BAT FROM TempTrans WHERE DLT IS NOT MDLT"
 
                 Using adp As New SQLiteDataAdapter(sql, con)
                     Dim dt As New DataTable()
@@ -60,6 +60,10 @@ Public Class frmDataEntry
             End Using
         Catch ex As Exception
             MsgBox("Error loading corrections layout: " & ex.Message, MsgBoxStyle.Critical)
+            ' Nothing was loaded, so there is nothing to save; the window may be closed and the
+            ' letters are not produced.
+            btnSaveCorrections.Enabled = False
+            IsSaved = True
         End Try
     End Sub
 
@@ -116,8 +120,8 @@ Public Class frmDataEntry
             ' Confirmation notification
             MsgBox("Data corrections saved successfully! Resuming letter generation...", MsgBoxStyle.Information)
 
-            ' Close out the correction window
-            Me.Close()
+            ' Close out the correction window; ShowDialog returns OK
+            Me.DialogResult = DialogResult.OK
 
         Catch ex As Exception
             MsgBox("Database error updating entries: " & ex.Message, MsgBoxStyle.Critical)
