@@ -1410,8 +1410,9 @@ Public Class BOHVW
                                 ' skipped.
                                 If fields Is Nothing OrElse fields.Length < 3 Then Continue While
 
-                                ' Pad short rows so that all expected columns exist
+                                ' Pad short rows so that all expected columns exist, as empty text
                                 If fields.Length < 23 Then ReDim Preserve fields(22)
+                                fields = Array.ConvertAll(fields, Function(f) If(f, ""))
 
                                 ' Handle empty column 2 shift
                                 If Not String.IsNullOrWhiteSpace(fields(0)) AndAlso _
