@@ -512,9 +512,11 @@ Partial Public Class PBCover
         Dim fontOfficeSize As Single = CSng(GetConfiggValue("FontOffice"))
         Dim fontAccountSize As Single = CSng(GetConfiggValue("FontAccount"))
         Dim fontSchemeSize As Single = CSng(GetConfiggValue("FontScheme"))
-        e.Graphics.DrawString(CBOffice2.Text.Trim(), New Font("Arial", fontOfficeSize, FontStyle.Bold), Brushes.Black, OfficeLeft + OffsetX, OfficeTop + OffsetY)
-        e.Graphics.DrawString(TBacc1.Text.Trim(), New Font("Arial", fontAccountSize, FontStyle.Bold), Brushes.Black, AccountLeft + OffsetX, AccountTop + OffsetY)
-        e.Graphics.DrawString(TBsch1.Text.Trim(), New Font("Arial", fontSchemeSize, FontStyle.Bold), Brushes.Black, SchemeLeft + OffsetX, SchemeTop + OffsetY)
+        Using fontOffice As New Font("Arial", fontOfficeSize, FontStyle.Bold), fontAccount As New Font("Arial", fontAccountSize, FontStyle.Bold), fontScheme As New Font("Arial", fontSchemeSize, FontStyle.Bold)
+            e.Graphics.DrawString(CBOffice2.Text.Trim(), fontOffice, Brushes.Black, OfficeLeft + OffsetX, OfficeTop + OffsetY)
+            e.Graphics.DrawString(TBacc1.Text.Trim(), fontAccount, Brushes.Black, AccountLeft + OffsetX, AccountTop + OffsetY)
+            e.Graphics.DrawString(TBsch1.Text.Trim(), fontScheme, Brushes.Black, SchemeLeft + OffsetX, SchemeTop + OffsetY)
+        End Using
         e.HasMorePages = False
     End Sub
     ''' <summary>
