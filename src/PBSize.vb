@@ -33,6 +33,16 @@ Public Class PBSize
             Next
         Next
 
+        ' Every saved value must be a number in the current locale.
+        Dim number As Double
+        For Each tb As TextBox In {TBPW, TBPH, TBPR, TBPX, TBPY, TBOL, TBOT, TBOW, TBOH, TBAL, TBAT, TBAW, TBAH, TBSL, TBST, TBSW, TBSH, TBOF, TBAF, TBSF}
+            If Not Double.TryParse(tb.Text, number) Then
+                MessageBox.Show($"{tb.Name} must be a number.", "SOLLAZA Help", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                tb.Focus()
+                Return
+            End If
+        Next
+
         Using conn As New SQLiteConnection(connectionString)
             conn.Open()
 
@@ -76,10 +86,9 @@ Public Class PBSize
         ' The same command is reused for every key, so the parameters from the previous call must
         ' be cleared first. Otherwise a second @Value and @Key would be added.
         cmd.Parameters.Clear()
-        ' Val takes the longest leading number and ignores the rest, with "." as the decimal point
-        ' whatever the culture. So "12.5mm" is stored as 12.5, and text with no leading digits
-        ' such as "abc" is stored as 0 without any warning.
-        cmd.Parameters.AddWithValue("@Value", Val(value))
+        ' The value is read with the current locale's decimal sign, the same one used when the
+        ' settings are loaded. BtnSave_Click has already checked that it is a number.
+        cmd.Parameters.AddWithValue("@Value", Double.Parse(value))
         cmd.Parameters.AddWithValue("@Key", key)
         cmd.ExecuteNonQuery()
     End Sub
