@@ -53,10 +53,16 @@ Partial Public Class PBCover
 
         Using conn As New SQLiteConnection(connStr)
             conn.Open()
-            ' ParseExact throws if TBDate is not dd-MM-yyyy, and nothing here catches it. Date1 is
+            ' A TBDate that is not dd-MM-yyyy is refused with a message. Date1 is
             ' kept as yyyy-MM-dd so that text comparison and ORDER BY on Date1 run year, then
             ' month, then day. The Date column keeps the text as typed.
-            Dim entryDate As String = DateTime.ParseExact(TBDate.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture).ToString("yyyy-MM-dd")
+            Dim parsedDate As DateTime
+            If Not DateTime.TryParseExact(TBDate.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) Then
+                MsgBox("Invalid date format. Please enter the date in DD-MM-YYYY format.", MsgBoxStyle.Exclamation)
+                TBDate.Focus()
+                Exit Sub
+            End If
+            Dim entryDate As String = parsedDate.ToString("yyyy-MM-dd")
             Dim accNum As String = TBacc1.Text.Trim()
 
             ' Duplicate check for "NEW PB" accounts
@@ -87,10 +93,10 @@ Partial Public Class PBCover
 
             ' 2. Verification: Check for valid previous balance (backdated balance POV)
             Dim prevBalanceObj As Object = Nothing
-            ' Takes the balance of the latest row dated on or before the entry date, with the
-            ' highest ID winning among same-day rows. That balance is the stock on hand before
-            ' this issue.
-            Using balCmd As New SQLiteCommand("SELECT Balance FROM PBStock1 WHERE Date1 <= @CurrentDate ORDER BY Date1 DESC, ID DESC LIMIT 1", conn)
+            ' Takes the balance of the latest row dated on or before the entry date, in the order
+            ' of the recalculation below (a day's receipts before its issues, then ID). That
+            ' balance is the stock on hand before this issue.
+            Using balCmd As New SQLiteCommand("SELECT Balance FROM PBStock1 WHERE Date1 <= @CurrentDate ORDER BY Date1 DESC, CASE WHEN Receipt > 0 THEN 0 ELSE 1 END DESC, ID DESC LIMIT 1", conn)
                 balCmd.Parameters.AddWithValue("@CurrentDate", entryDate)
                 prevBalanceObj = balCmd.ExecuteScalar()
             End Using
@@ -205,7 +211,13 @@ Partial Public Class PBCover
 
         Using conn As New SQLiteConnection(connStr)
             conn.Open()
-            Dim entryDate As String = DateTime.ParseExact(TBDate.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture).ToString("yyyy-MM-dd")
+            Dim parsedDate As DateTime
+            If Not DateTime.TryParseExact(TBDate.Text.Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, parsedDate) Then
+                MsgBox("Invalid date format. Please enter the date in DD-MM-YYYY format.", MsgBoxStyle.Exclamation)
+                TBDate.Focus()
+                Exit Sub
+            End If
+            Dim entryDate As String = parsedDate.ToString("yyyy-MM-dd")
             Dim accNum As String = TBacc.Text.Trim()
 
             ' Duplicate check for "NEW PB" accounts
