@@ -254,9 +254,9 @@ Partial Public Class SBLOD
                     cmd.Parameters.AddWithValue("@newName", tb17.Text.Trim())
                     cmd.Parameters.AddWithValue("@sentToHO", tb18.Text.Trim())
                     cmd.Parameters.AddWithValue("@t1", tb19.Text.Trim())
-                    ' T2 holds the TB13 date as year, month, day so it sorts as text. The "/" in a
-                    ' .NET custom format is replaced by the current culture's date separator.
-                    cmd.Parameters.AddWithValue("@formattedDate", parsedDate.ToString("yyyy/MM/dd"))
+                    ' T2 holds the TB13 date as year, month, day so it sorts as text. The invariant
+                    ' culture keeps the "/" whatever the machine's date separator.
+                    cmd.Parameters.AddWithValue("@formattedDate", parsedDate.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture))
 
                     cmd.ExecuteNonQuery()
                 End Using
@@ -484,7 +484,7 @@ Partial Public Class SBLOD
                     ' value.
                     cmd.Parameters.AddWithValue("@hoDate", tb27.Text.Trim())
                     cmd.Parameters.AddWithValue("@t1", TB28.Text.Trim())
-                    cmd.Parameters.AddWithValue("@formattedDate", parsedDate.ToString("yyyy/MM/dd"))
+                    cmd.Parameters.AddWithValue("@formattedDate", parsedDate.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture))
 
                     cmd.ExecuteNonQuery()
                 End Using

@@ -200,7 +200,7 @@ Partial Public Class SBLOD
                     cmd.Parameters.AddWithValue("@t1", tb36.Text.Trim())
                     ' T2 holds the same entry date as yyyy/MM/dd, a form that sorts correctly as
                     ' text.
-                    cmd.Parameters.AddWithValue("@formattedDate", parsedEntryDate.ToString("yyyy/MM/dd"))
+                    cmd.Parameters.AddWithValue("@formattedDate", parsedEntryDate.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture))
 
                     cmd.ExecuteNonQuery()
                 End Using
