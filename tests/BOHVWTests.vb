@@ -30,16 +30,18 @@ Public Class BOHVWTests
         UI.Sql("INSERT INTO [Last Balance] ([Acc no],[Name]) VALUES ('0999999999','Old Row')")
         Dim row = {"1", "123456789", "SB", "RAM KUMAR", "", "C001", "", "", "", "", "", "", """VILL RAMPUR,DIST X""", "", "5000", "01-04-2025", "Active",
                    "", "", "", "", "", "RAMPUR SO"}
-        Dim csv = UI.TempFile("LastBalance.csv", "S.No,Account No,Type,Name" & vbCrLf & String.Join(",", row) & vbCrLf)
+        Dim shortRow = "2,123456780,SB,SITA DEVI,,C002,,,,,,,VILL X,,700,01-04-2025,Active"
+        Dim csv = UI.TempFile("LastBalance.csv", "S.No,Account No,Type,Name" & vbCrLf & String.Join(",", row) & vbCrLf & shortRow & vbCrLf)
         UI.Run(Sub()
                    Dim f = UI.Open(Of BOHVW)()
                    UI.Click(f, "Button2")
                    UI.Answer(csv) : UI.Click(f, "Button7")
                End Sub)
         Assert.NotNull(UI.Said("1 records removed"))
-        Dim lb = UI.Sql("SELECT [Acc no],[Name],[Address],[BAT],[BO Name] FROM [Last Balance]")
-        Assert.Equal(1, lb.Rows.Count)
-        Assert.Equal({"0123456789", "Ram Kumar", "Vill Rampur, Dist X", "5000", "Rampur SO"}, lb.Rows(0).ItemArray.Select(Function(v) CStr(v)).ToArray())
+        Dim lb = UI.Sql("SELECT [Acc no],[Name],[Address],[BAT],[BO Name] FROM [Last Balance] ORDER BY [Acc no]")
+        Assert.Equal(2, lb.Rows.Count)
+        Assert.Equal({"0123456780", "Sita Devi", "Vill X", "700", ""}, lb.Rows(0).ItemArray.Select(Function(v) CStr(v)).ToArray())
+        Assert.Equal({"0123456789", "Ram Kumar", "Vill Rampur, Dist X", "5000", "Rampur SO"}, lb.Rows(1).ItemArray.Select(Function(v) CStr(v)).ToArray())
     End Sub
 
     <Fact>
@@ -78,13 +80,16 @@ Public Class BOHVWTests
     Public Sub HftrReportOfAnotherAmountIsRefused()
         UI.FreshDb() : Config()
         UI.Sql("INSERT INTO BOHVWTemp ([SlNo],[Account Number]) VALUES (1,'0555555555')")
-        Dim report = Hftr("10000", Wdl1)
-        UI.Run(Sub()
-                   Dim f = UI.Open(Of BOHVW)()
-                   UI.Answer(report) : UI.Click(f, "Button5")
-               End Sub)
-        Assert.NotNull(UI.Said("Invalid HVW Text File"))
-        Assert.Equal("0555555555", UI.Sql("SELECT [Account Number] FROM BOHVWTemp").Rows(0)(0))
+        ' 200000 holds the configured 20000 as its first digits.
+        For Each amount In {"10000", "200000"}
+            Dim report = Hftr(amount, Wdl1)
+            UI.Run(Sub()
+                       Dim f = UI.Open(Of BOHVW)()
+                       UI.Answer(report) : UI.Click(f, "Button5")
+                   End Sub)
+            Assert.NotNull(UI.Said("Invalid HVW Text File"))
+            Assert.Equal("0555555555", UI.Sql("SELECT [Account Number] FROM BOHVWTemp").Rows(0)(0))
+        Next
     End Sub
 
     <Fact>

@@ -99,6 +99,7 @@ Public Class BOdataTests
                    Application.DoEvents()
                    Assert.NotNull(UI.Said("must be filled before closing"))
                    Assert.True(f.Visible)
+                   Assert.Equal(0, UI.Sql("SELECT * FROM SystemConfig WHERE [Key] = 'From1'").Rows.Count)
                    For Each name In {"TBF2", "TBF3", "TBT1", "TBT2", "TBT3", "TBHigh"} : UI.Type(f, name, name & " value") : Next
                    UI.Type(f, "SOLID", "12345678")
                    f.Close()

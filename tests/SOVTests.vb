@@ -32,7 +32,10 @@ Public Class SOVTests
             Dim rows = {(1, "1234567890", "SBCHQ", "S100", "By cash", 5000, 0),
                         (2, "", "INCOM", "S100", "Commission", 20, 0),
                         (3, "2222222222", "RD", "S101", "CLOSURE", 0, 3000),
-                        (4, "2222222222", "RD", "S102", "INTEREST 2222222222", 0, 150)}
+                        (4, "2222222222", "RD", "S102", "INTEREST 2222222222", 0, 150),
+                        (5, "3333333333", "SB", "S103", "By clg 9876543210", 3000, 0),
+                        (6, "3333333333", "SB", "S104", "By clg 9876543210", 500, 0),
+                        (7, "3333333333", "SB", "S105", "By clg 9876543210", 200, 0)}
             For Each r In rows
                 Dim n = 13 + r.Item1
                 ws.Cell(n, "D").Value = r.Item1 : ws.Cell(n, "E").Value = r.Item2 : ws.Cell(n, "F").Value = r.Item3
@@ -46,13 +49,14 @@ Public Class SOVTests
                    UI.Click(f, "Button3")
                    Assert.NotNull(UI.Said("Transactions fetched for the date: 14-03-2025"))
                    Dim v = Application.OpenForms.OfType(Of SOVouchers)().Single()
-                   Assert.Equal("Voucher 1 of 2", UI.C(Of Label)(v, "lblCount").Text)
+                   Assert.Equal("Voucher 1 of 3", UI.C(Of Label)(v, "lblCount").Text)
                End Sub)
         Dim got = UI.Sql("SELECT SNo, [Account No], Deposit, Wdl, DI, [Trans Type] FROM SOTrans WHERE [Value Date] = '14-03-2025' ORDER BY SNo")
-        Assert.Equal(2, got.Rows.Count)
+        Assert.Equal(3, got.Rows.Count)
         Assert.Equal({"1", "1234567890", "5000", "0", "20", "Deposit"}, got.Rows(0).ItemArray.Select(Function(x) CStr(x)))
         Assert.Equal({"2", "2222222222", "0", "3150", "0", "Closed"}, got.Rows(1).ItemArray.Select(Function(x) CStr(x)))
-        Assert.Equal(2, UI.Sql("SELECT * FROM SOTrans1").Rows.Count)
+        Assert.Equal({"3333333333", "3700"}, {got.Rows(2)(1), got.Rows(2)(2)}.Select(Function(x) CStr(x)))
+        Assert.Equal(3, UI.Sql("SELECT * FROM SOTrans1").Rows.Count)
     End Sub
 
     <Fact>

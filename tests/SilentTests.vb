@@ -43,14 +43,18 @@ Public Class SilentTests
         Dim csv = TempCsv("Last Balance Report,,,,,,,,,,,,,,,,,,,,,,",
                           "S.No,Account No,,Name,,CIF Id,,,,,,,Address,,Balance,DLT,Status,,,,,,BO Name",
                           "1,123456789,,RAM KUMAR,,C100,,,,,,,""H NO 5,,MAIN ST"",,""1,234.50"",15-03-2020,Silent,,,,,,RAMPUR BO",
-                          "2,12345,,TOO SHORT,,C101,,,,,,,X,,10,15-03-2020,Silent,,,,,,RAMPUR BO")
+                          "2,12345,,TOO SHORT,,C101,,,,,,,X,,10,15-03-2020,Silent,,,,,,RAMPUR BO",
+                          "3,123456780,,SITA DEVI,,C102,,,,,,,Y,,20,15-03-2020,Silent")
         UI.Run(Sub()
                    Dim f = UI.Open(Of Silent)()
                    UI.Answer(csv)
                    UI.Click(f, "Button7")
-                   Assert.NotNull(UI.Said("Adress Data for 1 accounts"))
+                   Assert.NotNull(UI.Said("Adress Data for 2 accounts"))
                End Sub)
-        Dim row = UI.Sql("SELECT [Acc no], Name, [CIF Id], Address, BAT, Status, [BO Name] FROM [Last Balance]").Rows.Cast(Of DataRow).Single()
+        Dim rows = UI.Sql("SELECT [Acc no], Name, [CIF Id], Address, BAT, Status, [BO Name] FROM [Last Balance] ORDER BY [Acc no]").Rows
+        Assert.Equal(2, rows.Count)
+        Assert.Equal("0123456780", rows(0)(0))
+        Dim row = rows(1)
         Assert.Equal({"0123456789", "Ram Kumar", "C100", "H No 5, Main St", "1234.5", "Silent", "Rampur Bo"}, row.ItemArray.Select(Function(v) Convert.ToString(v)).ToArray())
     End Sub
 

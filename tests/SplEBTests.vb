@@ -207,9 +207,9 @@ Public Class SplEBTests
         Dim ssa = UI.TempFile("ssa.txt", head & "30042" & vbCrLf & "03-12-2026 M2234567/ 1/T 0123456789 /INR  BY CASH  700.00")
         UI.Run(Sub()
                    Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2")
-                   UI.Answer(sb)
-                   UI.Click(f, "btnImportTrans")
                    UI.Answer(ssa)
+                   UI.Click(f, "btnImportTrans")
+                   UI.Answer(sb)
                    UI.Click(f, "btnImportTrans")
                End Sub)
         Dim t = UI.Sql("SELECT AccountNo, [No of Trans in this FY], DLT, Amount, BOName FROM TempTrans ORDER BY AccountNo").Rows
