@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Data.SQLite
-Imports System.Collections.Generic
 Public Class HVWmemo
 
     Private Sub HVWmemo_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -1,7 +1,6 @@
 Imports System.Data.SQLite
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports System.IO
-Imports System.Linq
 
 Public Class kyc
     ' Database Connection Variables

@@ -1,4 +1,3 @@
-Imports System.Collections.Generic
 Imports System.Data.SQLite
 Imports System.IO
 
