@@ -34,9 +34,18 @@ Public Class KYCTests
                    UI.Type(f, "TBB2", "987654321")
                    UI.Click(f, "BtnSaveKYC")
                    Assert.NotNull(UI.Said("saved successfully"))
+                   ' Enter typed in the account number box, through the form's key preview, saves too.
+                   UI.Type(f, "TBB2", "555555555")
+                   UI.Type(f, "TBB3", "333333333333")
+                   Dim box = UI.C(Of TextBox)(f, "TBB3")
+                   box.Focus()
+                   GetType(Control).GetMethod("ProcessKeyMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                       Invoke(box, {Message.Create(box.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)})
+                   Application.DoEvents()
                End Sub)
         Assert.Equal({Today, DateTime.Today.ToString("yyyy-MM-dd"), "987654321", "222222222222", ""},
-                     UI.Sql("SELECT [Entry Date], Date1, CIFID, [Account Number], [Sent to HO on] FROM kyc ORDER BY ID DESC").Rows(0).ItemArray.Select(Function(v) v.ToString()))
+                     UI.Sql("SELECT [Entry Date], Date1, CIFID, [Account Number], [Sent to HO on] FROM kyc ORDER BY ID DESC").Rows(1).ItemArray.Select(Function(v) v.ToString()))
+        Assert.Equal("555555555", UI.Sql("SELECT CIFID FROM kyc ORDER BY ID DESC").Rows(0)(0))
     End Sub
 
     <Fact>
