@@ -127,6 +127,7 @@ Public Class SplEBTests
         Account("0012345678", "Kheri BO", "01/12/2026")
         Account("0111111111", "Kheri BO")
         Dim csv = UI.TempFile("receipts.csv", "123456789.0,05.12.2026" & vbCrLf & "0012345678,06/12/2026" & vbCrLf & "0555555555,06/12/2026" & vbCrLf & "0111111111,31/02/2026")
+        Dim left = Function() UI.Sql("SELECT AccountNo || ' ' || Status FROM TempInt ORDER BY AccountNo").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
         UI.Run(Sub()
                    Dim main = UI.Open(Of SplEB)()
                    UI.Click(main, "Button11")
@@ -137,11 +138,14 @@ Public Class SplEBTests
                    Assert.Equal("Total no of valid accounts for transfer: 1", UI.C(Of Label)(f, "LB4").Text)
                    UI.Click(f, "Button3")
                    Assert.NotNull(UI.Said("1 Records Updated"))
+                   Assert.Equal({"0012345678 Already received on 01.12.2026", "0111111111 INVALID DATE", "0555555555 INVALID"}, left())
+                   ' Saving the grid makes the row with the bad date VALID again; the next transfer keeps it for correction.
+                   UI.Click(f, "Button2")
+                   UI.Click(f, "Button3")
                End Sub)
         Dim m = UI.Sql("SELECT [" & FY & "] FROM MasterTable ORDER BY AccountNo").Rows.Cast(Of DataRow).Select(Function(r) Texts(r)(0))
         Assert.Equal({"01/12/2026", "", "05/12/2026"}, m)
-        Dim left = UI.Sql("SELECT AccountNo || ' ' || Status FROM TempInt ORDER BY AccountNo").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)))
-        Assert.Equal({"0012345678 Already received on 01.12.2026", "0111111111 INVALID DATE", "0555555555 INVALID"}, left)
+        Assert.Equal({"0111111111 INVALID DATE", "0555555555 INVALID"}, left())
     End Sub
 
     <Fact>
