@@ -274,19 +274,24 @@ Public Class SplEBTests
             UI.Sql("INSERT INTO SystemConfig ([Key], Value) VALUES (@p0, @p1)", kv.Item1, kv.Item2)
         Next
         Staged("0012345678", "Kheri BO", "10-12-2026", "05-12-2026")
+        Staged("0012345679", "Kheri BO", "10-12-2026", Nothing)
+        Dim listed As New List(Of String)
         UI.Run(Sub()
                    UI.Answer(CType(Sub(d As Form)
                                        Dim g = UI.C(Of DataGridView)(d, "dgvCorrections")
-                                       Assert.Equal("0012345678", g.Rows(0).Cells("AccountNo").Value)
-                                       g.Rows(0).Cells("MDLT").Value = "10-12-2026"
-                                       g.Rows(0).Cells("BAT").Value = "3500"
+                                       For Each r As DataGridViewRow In g.Rows
+                                           listed.Add(CStr(r.Cells("AccountNo").Value))
+                                           r.Cells("MDLT").Value = "10-12-2026"
+                                           r.Cells("BAT").Value = "3500"
+                                       Next
                                        d.BeginInvoke(New Action(Sub() UI.Click(d, "btnSaveCorrections")))
                                    End Sub, Action(Of Form)))
                    UI.Click(UI.ShowTab(UI.Open(Of SplEB)(), "TabPage2"), "btnGenerateLetters")
                    Assert.NotNull(UI.Said("corrections saved"))
-                   Assert.NotNull(UI.Said("1 letters generated"))
+                   Assert.NotNull(UI.Said("2 letters generated"))
                End Sub)
-        Assert.Equal({"10-12-2026", "3500"}, Texts(UI.Sql("SELECT MDLT, BAT FROM TempTrans").Rows(0)))
+        Assert.Equal({"0012345678", "0012345679"}, listed)
+        Assert.Equal({"10-12-2026", "3500", "10-12-2026", "3500"}, UI.Sql("SELECT MDLT, BAT FROM TempTrans ORDER BY AccountNo").Rows.Cast(Of DataRow).SelectMany(Function(r) Texts(r)))
     End Sub
 
     <Fact>
