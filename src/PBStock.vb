@@ -1193,12 +1193,7 @@ Public Class PBStock
                         ' states decide which statements run.
                         Dim tbl As DataTable = CType(DgvSB5A.DataSource, DataTable)
                         If tbl IsNot Nothing Then
-                            For Each r As DataRow In tbl.Rows
-                                If r.RowState = DataRowState.Added OrElse r.RowState = DataRowState.Modified Then
-                                    Dim d As DateTime
-                                    If DateTime.TryParseExact(r("Date").ToString().Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then r("Date1") = d.ToString("yyyy-MM-dd")
-                                End If
-                            Next
+                            SetDate1FromDate(tbl)
                             adapter.Update(tbl)
                         End If
                     End Using
@@ -1239,12 +1234,7 @@ Public Class PBStock
                     Using builder As New SQLiteCommandBuilder(adapter)
                         Dim tbl As DataTable = CType(DgvSB5.DataSource, DataTable)
                         If tbl IsNot Nothing Then
-                            For Each r As DataRow In tbl.Rows
-                                If r.RowState = DataRowState.Added OrElse r.RowState = DataRowState.Modified Then
-                                    Dim d As DateTime
-                                    If DateTime.TryParseExact(r("Date").ToString().Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then r("Date1") = d.ToString("yyyy-MM-dd")
-                                End If
-                            Next
+                            SetDate1FromDate(tbl)
                             adapter.Update(tbl)
                         End If
                     End Using
@@ -1259,6 +1249,19 @@ Public Class PBStock
             MsgBox("Error saving changes: " & ex.Message, MsgBoxStyle.Critical)
 
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Sets the hidden Date1 (yyyy-MM-dd) of new and edited grid rows from their dd-MM-yyyy Date,
+    ''' so that sorting, recalculation and the export see them. A Date that does not parse is left.
+    ''' </summary>
+    Private Shared Sub SetDate1FromDate(tbl As DataTable)
+        For Each r As DataRow In tbl.Rows
+            If r.RowState = DataRowState.Added OrElse r.RowState = DataRowState.Modified Then
+                Dim d As DateTime
+                If DateTime.TryParseExact(r("Date").ToString().Trim(), "dd-MM-yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then r("Date1") = d.ToString("yyyy-MM-dd")
+            End If
+        Next
     End Sub
 
     Private Sub DgvSB5_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DgvSB5.CellContentClick
