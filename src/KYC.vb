@@ -855,11 +855,7 @@ Public Class kyc
             Try
                 workbook.SaveAs(saveDialog.FileName)
             Catch ex As Exception
-                workbook.Close(False)
-                excelApp.Quit()
-                ReleaseObject(worksheet)
-                ReleaseObject(workbook)
-                ReleaseObject(excelApp)
+                QuitExcelUnsaved(excelApp, workbook, worksheet)
                 lblstatusreport.Visible = False
                 MessageBox.Show("Error saving Excel file: " & ex.Message, "Excel Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
@@ -1107,6 +1103,15 @@ Public Class kyc
             Return False
         End Try
     End Function
+
+    ' Closes a failed export's workbook without saving, quits Excel and releases all three.
+    Private Sub QuitExcelUnsaved(excelApp As Excel.Application, workbook As Excel.Workbook, worksheet As Excel.Worksheet)
+        If workbook IsNot Nothing Then workbook.Close(False)
+        excelApp.Quit()
+        ReleaseObject(worksheet)
+        ReleaseObject(workbook)
+        ReleaseObject(excelApp)
+    End Sub
 
     ' Release a COM object and clean up memory
     Private Sub ReleaseObject(obj As Object)
@@ -1667,13 +1672,7 @@ Public Class kyc
             End Using
 
         Catch ex As Exception
-            If excelApp IsNot Nothing Then
-                If workbook IsNot Nothing Then workbook.Close(False)
-                excelApp.Quit()
-                ReleaseObject(worksheet)
-                ReleaseObject(workbook)
-                ReleaseObject(excelApp)
-            End If
+            If excelApp IsNot Nothing Then QuitExcelUnsaved(excelApp, workbook, worksheet)
             lblstatusreport.Visible = False
             MessageBox.Show($"Error generating KYC report:" & vbCrLf & vbCrLf &
                             ex.Message,
@@ -1792,11 +1791,7 @@ Public Class kyc
             Try
                 workbook.SaveAs(saveDialog.FileName)
             Catch ex As Exception
-                workbook.Close(False)
-                excelApp.Quit()
-                ReleaseObject(worksheet)
-                ReleaseObject(workbook)
-                ReleaseObject(excelApp)
+                QuitExcelUnsaved(excelApp, workbook, worksheet)
                 lblstatusreport.Visible = False
                 MessageBox.Show("Error saving Excel file: " & ex.Message, "Excel Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
