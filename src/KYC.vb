@@ -596,7 +596,7 @@ Public Class kyc
                 ' BETWEEN is inclusive at both ends, and Date1 has no time part. From 01-03-2024
                 ' to 31-03-2024 therefore matches Date1 values '2024-03-01' through '2024-03-31'.
                 ' The filter is on entry date only, so rows already sent are included too.
-                ' Exporting from this view overwrites their earlier [Sent to HO on] date.
+                ' Exporting from this view keeps their earlier [Sent to HO on] date.
                 Dim dt As New DataTable()
                 Using adapter As New SQLiteDataAdapter(selectQuery, conn)
                     adapter.SelectCommand.Parameters.AddWithValue("@DateFrom", fromSqlDate)
@@ -725,7 +725,8 @@ Public Class kyc
 
                 ' Iterate through the records in DgvKYC1 (report data view) and update to database
                 For Each row As DataGridViewRow In DgvKYC1.Rows
-                    If Not row.IsNewRow Then
+                    ' A row sent earlier keeps its [Sent to HO on] date, so its batch stays whole.
+                    If Not row.IsNewRow AndAlso String.IsNullOrWhiteSpace(Convert.ToString(row.Cells("Sent to HO on").Value)) Then
                         ' Get the ID of the record to update
                         Dim recordId As Integer = Convert.ToInt32(row.Cells("ID").Value)
 
@@ -926,7 +927,8 @@ Public Class kyc
 
                 ' Iterate through the records in DgvKYC1 (report data view) and update to database
                 For Each row As DataGridViewRow In DgvKYC1.Rows
-                    If Not row.IsNewRow Then
+                    ' A row sent earlier keeps its [Sent to HO on] date, so its batch stays whole.
+                    If Not row.IsNewRow AndAlso String.IsNullOrWhiteSpace(Convert.ToString(row.Cells("Sent to HO on").Value)) Then
                         ' Get the ID of the record to update
                         Dim recordId As Integer = Convert.ToInt32(row.Cells("ID").Value)
 
