@@ -452,8 +452,18 @@ Partial Public Class PBCover
             Using conn As New SQLiteConnection(connStr)
                 conn.Open()
                 For Each dr As DataRow In dt.Rows
+                    ' A deleted row's fields can be read only in their original version; a row that was
+                    ' stored is deleted from the table too.
+                    If dr.RowState = DataRowState.Deleted Then
+                        Dim oldId As Object = dr("ID", DataRowVersion.Original)
+                        If Not IsDBNull(oldId) AndAlso IsNumeric(oldId) Then
+                            Using cmd As New SQLiteCommand("DELETE FROM MultiEntryTable1 WHERE ID=@ID", conn)
+                                cmd.Parameters.AddWithValue("@ID", Convert.ToInt32(oldId))
+                                cmd.ExecuteNonQuery()
+                            End Using
+                        End If
                     ' Unchanged rows are skipped, so only edited or new rows are written.
-                    If dr.RowState <> DataRowState.Unchanged AndAlso dr.RowState <> DataRowState.Detached Then
+                    ElseIf dr.RowState <> DataRowState.Unchanged AndAlso dr.RowState <> DataRowState.Detached Then
                         ' Check if row is completely empty
                         Dim isEmpty As Boolean = True
                         For Each col As DataColumn In dt.Columns

@@ -217,6 +217,11 @@ Public Class PBCoverTests
                    Assert.NotNull(UI.Said("Changes saved successfully"))
                    Assert.Equal(1, UI.Sql("SELECT * FROM MultiEntryTable1 WHERE SNo = 1 AND RefNo = 'CC77'").Rows.Count)
                    Assert.Equal(1, UI.Sql("SELECT * FROM MultiEntryTable1 WHERE SNo = '4009999N'").Rows.Count)
+                   ' What the Delete key does to a selected row of the bound grid.
+                   DirectCast(grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) Convert.ToString(r.Cells("RefNo").Value) = "CC77").DataBoundItem, DataRowView).Delete()
+                   UI.Click(f, "BtnSave50Rows")
+                   Assert.Equal(2, UI.Seen.Where(Function(m) m = "Changes saved successfully.").Count())
+                   Assert.Equal(0, UI.Sql("SELECT * FROM MultiEntryTable1 WHERE RefNo = 'CC77'").Rows.Count)
                    UI.Click(f, "Button4")
                    Assert.Equal(0, UI.Sql("SELECT * FROM MultiEntryTable1").Rows.Count)
                    Assert.Equal(2, grid.Rows.Count)
