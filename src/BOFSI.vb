@@ -1,4 +1,6 @@
 Imports System.Data.SQLite
+Imports System.Security.Cryptography
+Imports System.Text
 
 Public Class BOFSI
     Private Sub BOFSI_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -259,7 +261,7 @@ Public Class BOFSI
         ' --- 3. Data to Save (Key-Value Pairs) ---
         Dim configToSave As New Dictionary(Of String, String) From {
             {"epostu", epostu.Text.Trim()},
-            {"epostpw", epostpw.Text.Trim()}
+            {"epostpw", Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(epostpw.Text.Trim()), Nothing, DataProtectionScope.CurrentUser))}
         }
 
         ' --- 4. Execute UPSERT query within a transaction ---
@@ -334,7 +336,13 @@ Public Class BOFSI
                                 If key = "epostu" Then
                                     epostu.Text = value
                                 ElseIf key = "epostpw" Then
-                                    epostpw.Text = value
+                                    ' The password is stored protected for this Windows user; a value
+                                    ' saved in plain text before that is read as it stands.
+                                    Try
+                                        epostpw.Text = Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(value), Nothing, DataProtectionScope.CurrentUser))
+                                    Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is CryptographicException
+                                        epostpw.Text = value
+                                    End Try
                                 End If
                             End If
                         End While

@@ -103,9 +103,14 @@ Public Class PBCoverTests
                    UI.Type(cfg, "epostpw", "secret")
                    UI.Click(cfg, "btnSaveEPost")
                    Assert.NotNull(UI.Said("ePost credentials updated"))
+                   cfg.Close()
+                   UI.Click(f, "Button3")
+                   cfg = Application.OpenForms.OfType(Of BOFSI)().Single()
+                   Assert.Equal("rampur.bo|secret", UI.C(Of TextBox)(cfg, "epostu").Text & "|" & UI.C(Of TextBox)(cfg, "epostpw").Text)
                End Sub)
         Assert.Equal(0, UI.Sql("SELECT * FROM BOFSI1").Rows.Count)
-        Assert.Equal("rampur.bo|secret", String.Join("|", UI.Sql("SELECT Value FROM SystemConfig WHERE Key IN ('epostu', 'epostpw') ORDER BY Key DESC").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)))))
+        Assert.Equal("rampur.bo", UI.Sql("SELECT Value FROM SystemConfig WHERE Key = 'epostu'").Rows(0)(0))
+        Assert.DoesNotContain("secret", CStr(UI.Sql("SELECT Value FROM SystemConfig WHERE Key = 'epostpw'").Rows(0)(0)))
     End Sub
 
     <Fact>
