@@ -9,7 +9,7 @@ Partial Public Class SplEB
         Try
             ' --- SECURITY AUTHORIZATION CHECK ---
             Dim adminPassword As String = "<ADMIN_PASSWORD>"
-            Dim userInput As String = InputBox("The Admin passwprd is <ADMIN_PASSWORD>. Enter the Admin Password to authorize clearing all Master Data from DB:", "Database Security Authorization")
+            Dim userInput As String = InputBox("Enter the Admin Password to authorize clearing all Master Data from DB:", "Database Security Authorization")
 
             ' If password does not match, show error and exit immediately
             If userInput <> adminPassword Then

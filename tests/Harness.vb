@@ -177,6 +177,7 @@ Public Module UI
                         f.DialogResult = DialogResult.OK
                     End If
                 ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox)().Any() Then ' VB's InputBox
+                    Seen.Add(String.Join(" ", f.Controls.OfType(Of Label)().Select(Function(l) l.Text)))
                     Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
                     Dim answer = If(Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is String, CStr(Answers.Dequeue()), Nothing)
                     If answer Is Nothing Then

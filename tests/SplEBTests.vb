@@ -372,7 +372,7 @@ Public Class SplEBTests
     End Sub
 
     <Fact>
-    Public Sub WipingAllNeedsTheAdminPasswordShownInItsPrompt()
+    Public Sub WipingAllNeedsTheAdminPasswordThatItsPromptDoesNotShow()
         UI.FreshDb()
         UI.Run(Sub() SaveYear())
         Account("0012345678", "Kheri BO")
@@ -381,6 +381,7 @@ Public Class SplEBTests
                    Dim f = UI.ShowTab(UI.Open(Of SplEB)(), "TabPage3")
                    UI.Answer("secret")
                    UI.Click(f, "Button1")
+                   Assert.DoesNotContain("<ADMIN_PASSWORD>", UI.Said("Enter the Admin Password"))
                    Assert.NotNull(UI.Said("Authorization Failed"))
                    Assert.Equal(1L, UI.Sql("SELECT COUNT(*) FROM MasterTable").Rows(0)(0))
                    UI.Answer("<ADMIN_PASSWORD>")
