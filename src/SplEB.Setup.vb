@@ -43,8 +43,7 @@ Partial Public Class SplEB
 
         ' --- Populate Financial Years ---
         CBFY.Items.Clear()
-        ' The list always starts at 2025-2026, which is also the base year used by
-        ' InitializeDynamicFY. It runs to the current year plus 15.
+        ' The list always starts at 2025-2026 and runs to the current year plus 15.
         Dim startYear As Integer = 2025
         Dim endYear As Integer = DateTime.Now.Year + 15
         For y As Integer = startYear To endYear
@@ -561,9 +560,10 @@ Partial Public Class SplEB
     End Sub
 
     ''' <summary>
-    ''' Builds fyColumns as ten names starting at the chosen year, but WorkingFYColumn counts from a
-    ''' fixed 2025 base. For example, "2027-2028" matches at i = 2, so WorkingFYColumn = 3 + 2 = 5.
-    ''' Any year before 2025 or after 2034-2035 leaves it at -1.
+    ''' Builds fyColumns as ten names starting at the chosen year. WorkingFYColumn counts from the
+    ''' first FY column of MasterTable, the year saved when btnSaveFY_Click built it. For example,
+    ''' "2027-2028" in a table built for 2025-2026 matches at i = 2, so WorkingFYColumn = 3 + 2 = 5.
+    ''' A year outside the table's ten leaves it at -1.
     ''' </summary>
     Public Sub InitializeDynamicFY(selectedFY As String)
         Try
@@ -573,7 +573,14 @@ Partial Public Class SplEB
             Dim startYear As Integer = Integer.Parse(selectedFY.Split("-"c)(0))
             fyColumns = New String(9) {}
             WorkingFYColumn = -1
-            Dim baseYear As Integer = 2025
+            Dim baseYear As Integer = startYear
+            Using cn As New SQLiteConnection("Data Source=" & Path.Combine(Application.StartupPath, "SOLLAZA.db") & ";Version=3;")
+                cn.Open()
+                Using cmdBase As New SQLiteCommand("SELECT name FROM pragma_table_info('MasterTable') WHERE substr(name, 1, 3) = 'FY_' ORDER BY cid LIMIT 1", cn)
+                    Dim firstCol = cmdBase.ExecuteScalar()
+                    If firstCol IsNot Nothing Then baseYear = Integer.Parse(firstCol.ToString().Split("_"c)(1))
+                End Using
+            End Using
 
             For i As Integer = 0 To 9
                 Dim s As Integer = startYear + i
