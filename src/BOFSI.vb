@@ -95,8 +95,8 @@ Public Class BOFSI
                 ' "10", a text MAX gives "9" but the integer MAX is 10, so the next number is 11.
                 Using cmd As New SQLiteCommand(getMaxSnoQuery, connection)
                     Dim maxSno As Object = cmd.ExecuteScalar()
-                    ' Deleted rows leave gaps that are not refilled. Only deleting the highest
-                    ' S.NO lets that number be issued again.
+                    ' A delete numbers the rows left 1 to n again, so the next number follows
+                    ' the last of them.
                     If maxSno IsNot Nothing AndAlso Not IsDBNull(maxSno) Then
                         sNo = Convert.ToInt32(maxSno) + 1
                     End If
@@ -225,6 +225,12 @@ Public Class BOFSI
                     Using cmd As New SQLiteCommand(deleteQuery, connection)
                         cmd.Parameters.AddWithValue("@ID", recordId)
                         cmd.ExecuteNonQuery()
+                    End Using
+
+                    ' The offices left are numbered 1 to n again in their order, because PBCover
+                    ' labels button BOi by S.NO i but fills and shows the buttons by position.
+                    Using cmdRenumber As New SQLiteCommand("UPDATE BOFSI1 SET [S.NO] = (SELECT COUNT(*) FROM BOFSI1 b WHERE b.ID <= BOFSI1.ID)", connection)
+                        cmdRenumber.ExecuteNonQuery()
                     End Using
                 End Using
 

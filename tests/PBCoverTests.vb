@@ -95,6 +95,10 @@ Public Class PBCoverTests
                    Next
                    Assert.NotNull(UI.Said("Duplicate entry found"))
                    Assert.Equal({"1", "Rampur BO", "RMP", "4001234N"}, UI.Sql("SELECT [S.NO], BOname1, BOname, BOcode FROM BOFSI1").Rows.Cast(Of DataRow).Single().ItemArray.Select(Function(v) CStr(v)).ToArray())
+                   UI.Type(cfg, "CBON", "Sitapur BO")
+                   UI.Type(cfg, "TBON", "STP")
+                   UI.Type(cfg, "TBOF", "4005678N")
+                   UI.Click(cfg, "BtnSaveBOFSI")
                    Dim grid = UI.C(Of DataGridView)(cfg, "DgvBOFSI")
                    grid.CurrentCell = grid.Rows(0).Cells("BOname")
                    UI.Click(cfg, "BtnDeleteBOFSI")
@@ -108,7 +112,7 @@ Public Class PBCoverTests
                    cfg = Application.OpenForms.OfType(Of BOFSI)().Single()
                    Assert.Equal("rampur.bo|secret", UI.C(Of TextBox)(cfg, "epostu").Text & "|" & UI.C(Of TextBox)(cfg, "epostpw").Text)
                End Sub)
-        Assert.Equal(0, UI.Sql("SELECT * FROM BOFSI1").Rows.Count)
+        Assert.Equal({"1", "STP"}, UI.Sql("SELECT [S.NO], BOname FROM BOFSI1").Rows.Cast(Of DataRow).Single().ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal("rampur.bo", UI.Sql("SELECT Value FROM SystemConfig WHERE Key = 'epostu'").Rows(0)(0))
         Assert.DoesNotContain("secret", CStr(UI.Sql("SELECT Value FROM SystemConfig WHERE Key = 'epostpw'").Rows(0)(0)))
     End Sub
