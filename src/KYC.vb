@@ -825,6 +825,8 @@ Public Class kyc
         ' Add data starting from row 9
         Dim recordRowIndex As Integer = 9
         For Each row As DataRow In dt.Rows
+            ' A row removed from the report grid with the Delete key is left out.
+            If row.RowState = DataRowState.Deleted Then Continue For
             For i = 0 To exportColumns.Count - 1
                 Dim columnName As String = exportColumns(i).ColumnName
                 Dim cellValue As String = row(columnName).ToString()
@@ -996,6 +998,8 @@ Public Class kyc
         ' Add data starting from row 4
         Dim recordRowIndex As Integer = 4
         For Each row As DataRow In dt.Rows
+            ' A row removed from the report grid with the Delete key is left out.
+            If row.RowState = DataRowState.Deleted Then Continue For
             For i = 0 To exportColumns.Count - 1
                 Dim columnName As String = exportColumns(i).ColumnName
                 Dim cellValue As String = row(columnName).ToString()

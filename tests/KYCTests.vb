@@ -118,17 +118,19 @@ Public Class KYCTests
 
     <Fact>
     Public Sub GenerateReportStampsTheSentDateAndWritesTheCoveringList()
-        Seed(("111111111", "1111111111", 9, ""), ("222222222", "222222222222", 1, ""), ("333333333", "3333333333", 0, "01-01-2025"))
+        Seed(("111111111", "1111111111", 9, ""), ("222222222", "222222222222", 1, ""), ("333333333", "3333333333", 0, "01-01-2025"), ("444444444", "4444444444", 0, ""))
         Dim file = Path.Combine(UI.TempDir(), "kyc.xlsx")
         UI.Run(Sub()
                    Dim f = UI.ShowTab(UI.Open(Of kyc)(), "TabPage5")
                    UI.Type(f, "TBDatefrom", Earlier.ToString("dd-MM-yyyy"))
                    UI.Click(f, "Button10")
+                   ' What the Delete key does to a selected row of the report grid.
+                   DirectCast(UI.C(Of DataGridView)(f, "DgvKYC1").Rows(2).DataBoundItem, DataRowView).Delete()
                    UI.Answer(DialogResult.Yes, file)
                    UI.Click(f, "Button1")
                    Assert.NotNull(UI.Said("created successfully"))
                End Sub)
-        Assert.Equal({"", Today, "01-01-2025"}, UI.Sql("SELECT [Sent to HO on] FROM kyc ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+        Assert.Equal({"", Today, "01-01-2025", ""}, UI.Sql("SELECT [Sent to HO on] FROM kyc ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
         Assert.Equal("Name of the SO- Rampur SO", RowOf(file, 3)(0))
         Assert.Equal("Name of the HO - Bareilly HO", RowOf(file, 4)(0))
         Assert.Equal("To: The In-Charge, CBS-CPC, CPC Lucknow", RowOf(file, 5)(0))
