@@ -574,7 +574,7 @@ Partial Public Class SplEB
             fyColumns = New String(9) {}
             WorkingFYColumn = -1
             Dim baseYear As Integer = startYear
-            Using cn As New SQLiteConnection("Data Source=" & Path.Combine(Application.StartupPath, "SOLLAZA.db") & ";Version=3;")
+            Using cn As New SQLiteConnection(conStr)
                 cn.Open()
                 Using cmdBase As New SQLiteCommand("SELECT name FROM pragma_table_info('MasterTable') WHERE substr(name, 1, 3) = 'FY_' ORDER BY cid LIMIT 1", cn)
                     Dim firstCol = cmdBase.ExecuteScalar()
